@@ -248,7 +248,7 @@ Public Class FormGame
             Case "任意词"
                 condition = "select CM,ID from " & tName & " where(instr(CM,'" & mfDelim & "' )=0 and len(CM) >=3 )"
         End Select
-        blnOk = DataSeek(conn, tName, condition)
+        blnOk = ModSub.DataSeek(conn, tName, condition)
         If Not blnOk Then
             ' An unreadable database ends the whole program here.
             MsgBox("数据库损坏，请重新启动或安装！", vbOKOnly + vbInformation, "友情提示")
@@ -292,7 +292,7 @@ Public Class FormGame
             Case "任意句"
                 condition = "select CM,ID from " & tName & " where(instr(CM,'" & mfDelim & "' ) > 0 and len(CM)>=9 )"
         End Select
-        blnOk = DataSeek(conn, tName, condition)
+        blnOk = ModSub.DataSeek(conn, tName, condition)
         MeNet.ProgressBar1.Value = 30
         If Not blnOk Then
             MsgBox("数据库损坏，请重新启动或安装！", vbOKOnly + vbInformation, "友情提示")
@@ -599,7 +599,7 @@ Public Class FormGame
                 endSoundPlayer.Play()
                 Exit Sub
             End If
-            curDqsj = Timer       '取当前时间
+            curDqsj = DateAndTime.Timer       '取当前时间
             ' Ticks on steps 1, 5, 9 and so on, which is once every four marks.
             If jdjs Mod 4 = 1 Then
                 Dim mSoundPlayer As New SoundPlayer
@@ -1356,7 +1356,7 @@ ShowMfwc:   '词魔方显示
                             If arrWmWzJj(xxx, 3) = "h" Then
                                 col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(xxx, 2), True))
                             Else
-                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(xxx, 2)))
+                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(xxx, 2), False))
                             End If
                             ' Cells sit on a 52 px pitch (jd) and are 50 px wide (mfR), leaving 2
                             ' px gaps. Cell 6 is column 2, row 1, at x = 214 and y = 192.

@@ -8,7 +8,7 @@ Imports System.Drawing.Imaging
 Partial Public Class FormNet
     Inherits System.Windows.Forms.Form
 
-    Private Sub FormWzb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FormWzb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '销毁剩下的图片
         backImgUrl = Nothing
         backImgUrlChange = Nothing
@@ -101,9 +101,9 @@ Partial Public Class FormNet
     ''' <summary>
     ''' Closing this form ends the whole process, after lowering these two flags.
     ''' </summary>
-    Friend Sub wzb_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Friend Sub wzb_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         SeekImgRun = False
-        blnCjpd = False
+        FormGame.blnCjpd = False
         End
     End Sub
 
@@ -190,7 +190,7 @@ Partial Public Class FormNet
                     wd = HttpUtility.UrlEncode(word.cm, Encoding.GetEncoding("GB2312")).ToUpper
                     Try
                         Dim webAddress As String = "http://dict.baidu.com/s?wd=" & wd & "&tn=dict"
-                        Dim objIeNew As Object = CreateObject("INTERNETEXPLORER.APPLICATION\")
+                        Dim objIeNew As Object = CreateObject("INTERNETEXPLORER.APPLICATION")
                         With objIeNew
                             .Navigate(webAddress)
                             .Visible = True
@@ -226,7 +226,7 @@ Partial Public Class FormNet
             If tmpHome <> Nothing Then
                 Dim objIeNew As Object
                 Try
-                    objIeNew = CreateObject("INTERNETEXPLORER.APPLICATION\")
+                    objIeNew = CreateObject("INTERNETEXPLORER.APPLICATION")
                     With objIeNew
                         .Navigate(tmpHome)
                         .Visible = True

@@ -150,7 +150,7 @@ Loop2:  SeekImgRun = False : musicFile = Nothing
             Dim TbNm, MdbName, sql As String
             TbNm = "hfck" : MdbName = DirPath & "data\hfck.mdb" : sql = Nothing
             sql = "select PY,CY from " & TbNm & " where (ID=" & word.ID & ")"
-            Dim blnSeek As Boolean = DataSeek(MdbName, TbNm, sql)
+            Dim blnSeek As Boolean = ModSub.DataSeek(MdbName, TbNm, sql)
             MeNet.ProgressBar1.Value = 25
             If blnSeek Then
                 Dim shrRows As Short = MdbTable.Rows.Count

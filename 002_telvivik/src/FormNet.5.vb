@@ -466,7 +466,7 @@ br_Equal:
         strFileName = DirPath & "data\hzck.mdb"
         ' Single quotes are doubled so the encrypted text stays inside the Jet SQL literal.
         strSql = "select ZF,JB from " & strJc_Jw & " where ( CM='" & Replace(strCmVar, "'", "''") & "')"
-        blnDataSeek = DataSeek(strFileName, strJc_Jw, strSql)
+        blnDataSeek = ModSub.DataSeek(strFileName, strJc_Jw, strSql)
         strZf = Nothing
         intDj = 0
 
@@ -525,7 +525,7 @@ br_Equal:
 
         strFileName = DirPath & "data\hzck.mdb"
         strSql = "select ZF,JB from " & strJc_Jw & " where ( CM='" & Replace(strCmVar, "'", "''") & "')"
-        blnDataSeek = DataSeek(strFileName, strJc_Jw, strSql)
+        blnDataSeek = ModSub.DataSeek(strFileName, strJc_Jw, strSql)
         strZf = Nothing
         intDj = 0
 

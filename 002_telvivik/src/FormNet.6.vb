@@ -22,7 +22,7 @@ Partial Public Class FormNet
             Url = "http://dict.baidu.com/s?wd=" & word0 & "&tn=dict"
             ' The browser is created by late-bound COM automation. Any failure here or in Navigate
             ' lands in the empty Catch, so the user gets no message.
-            ie = CreateObject("INTERNETEXPLORER.APPLICATION\")
+            ie = CreateObject("INTERNETEXPLORER.APPLICATION")
             ie.Navigate(Url)
             ie.Visible = True
         Catch ex As Exception
@@ -284,7 +284,7 @@ Partial Public Class FormNet
 
         Try
             Url = "http://dict.baidu.com/s?wd=" & word0 & "&tn=dict"
-            ie = CreateObject("INTERNETEXPLORER.APPLICATION\")
+            ie = CreateObject("INTERNETEXPLORER.APPLICATION")
             ie.Navigate(Url)
             ie.Visible = True
         Catch ex As Exception

@@ -1238,4 +1238,21 @@ mTesting:   ixp = Int(Rnd() * 40)
         drw.bitSave.Dispose() : drw.grpDraw.Dispose()
         Return DrawedBitmap
     End Function
+    ''' <summary>
+    ''' Draws a five-petal flower shrW pixels across: pink petals round a yellow centre.
+    ''' </summary>
+    Friend Function Flower(ByVal shrW As Int16) As Drawing.Bitmap
+        Dim bit As New Drawing.Bitmap(shrW, shrW)
+        Dim grp As Graphics = Graphics.FromImage(bit)
+        grp.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        grp.TranslateTransform(shrW / 2, shrW / 2)
+        Dim petal As New Drawing.RectangleF(-shrW / 8, -shrW / 2, shrW / 4, shrW / 2)
+        For i As Integer = 0 To 4
+            grp.FillEllipse(New SolidBrush(Drawing.Color.FromArgb(200, 255, 105, 180)), petal)
+            grp.RotateTransform(72)
+        Next
+        grp.FillEllipse(Brushes.Yellow, -shrW \ 10, -shrW \ 10, shrW \ 5, shrW \ 5)
+        grp.Dispose()
+        Return bit
+    End Function
 End Module

@@ -455,7 +455,7 @@ label_1:
     MeNet.ProgressBar1.Value = 15
     For i = 0 To arrGjcLb.Length - 1
       sql_ = "select ID,YM,CM,CX,JG from " & strTable & " where (instr(CM,'" & arrGjcLb(i) & "') > 0)"
-      gb = DataSeek(strData, strTable, sql_)
+      gb = ModSub.DataSeek(strData, strTable, sql_)
       If gb Then
         yXl1 = MdbTable.Rows.Count
         If yXl1 > 0 Then
@@ -641,7 +641,7 @@ label_1:
   '执行Sql语句搜索....
   Friend Sub GetSeekData(ByVal strData As String, ByVal tableName As String, _
     ByVal strSql As String)
-    Dim bR As Boolean = DataSeek(strData, tableName, strSql) : MeNet.ProgressBar1.Value = 30
+    Dim bR As Boolean = ModSub.DataSeek(strData, tableName, strSql) : MeNet.ProgressBar1.Value = 30
     If bR Then
       Dim shCnt As Short, iLoop As Integer, findIdx As Integer : shCnt = MdbTable.Rows.Count
       MeNet.mnuText.Text = "查到记录数：" & shCnt
@@ -676,7 +676,7 @@ label_1:
         Array.Sort(arrSeekIdx) : MeNet.ProgressBar1.Value = 50
         tableName = "hzck" : strData = DirPath & "data\" & tableName & ".mdb"
         strSql = "select ID,YM,CM,CX,JG from " & tableName & " Order By ID ASC"
-        bR = DataSeek(strData, tableName, strSql)
+        bR = ModSub.DataSeek(strData, tableName, strSql)
         If bR Then
           CntSum = MdbTable.Rows.Count : Dim tempId As Integer, index As Integer
           For Ni = arrSeekIdx(0) - 1 To CntSum - 1
@@ -712,7 +712,7 @@ label_1:
         Select Case cxcy
           Case "单词"
             sql = "select CM,FJ,CY from " & StrTable & " where (CM like '" & SqlStr(strKey) & "%')"
-            bR = DataSeek(strData, StrTable, sql)
+            bR = ModSub.DataSeek(strData, StrTable, sql)
             If bR Then
               DrawSpaceGrid(50, False)
               shCnt = MdbTable.Rows.Count : ReDim arrWmWzJj(shCnt - 1, 4)
@@ -724,7 +724,7 @@ label_1:
           Case "相关词"
             StrTable = "yyck" : strData = DirPath & "data\yyck.mdb"
             sql = "select CY from " & StrTable & " where (CM = '" & SqlStr(strKey) & "')"
-            bR = DataSeek(strData, StrTable, sql)
+            bR = ModSub.DataSeek(strData, StrTable, sql)
             If bR Then
               MdbRow = MdbTable.Rows(0) : Dim objValue As String : objValue = CStr(MdbRow(0))
               Dim arrCyfc() As String : bR = CyFc(objValue, arrCyfc) : DrawSpaceGrid(50, False)
@@ -733,7 +733,7 @@ label_1:
                 For i1 As Integer = 0 To UBound(arrCyfc)
                   objValue = arrCyfc(i1)
                   sql = "select CM,FJ,CY from " & StrTable & " where (instr(CY,'" & SqlStr(objValue) & "') > 0)"
-                  bR = DataSeek(strData, StrTable, sql)
+                  bR = ModSub.DataSeek(strData, StrTable, sql)
                   If bR Then
                     shCnt = MdbTable.Rows.Count
                     If i1 = 0 Then
@@ -761,7 +761,7 @@ label_1:
             End If
           Case "按中文"
             sql = "select CM,FJ,CY from " & StrTable & " where (instr(CY,'" & SqlStr(strKey) & "') > 0)"
-            bR = DataSeek(strData, StrTable, sql)
+            bR = ModSub.DataSeek(strData, StrTable, sql)
             If bR Then
               DrawSpaceGrid(50, False) : shCnt = MdbTable.Rows.Count : ReDim arrWmWzJj(shCnt - 1, 4)
               For i2 As Integer = 0 To shCnt - 1
@@ -775,7 +775,7 @@ label_1:
               Beep() : MeNet.mnuText.Text = "至少要三个字符！"
             Else
               sql = "select CM,FJ,CY from " & StrTable & " where (len(CM)= " & strKey.Length & ")"
-              bR = DataSeek(strData, StrTable, sql)
+              bR = ModSub.DataSeek(strData, StrTable, sql)
               If bR Then
                 DrawSpaceGrid(50, False) : shCnt = MdbTable.Rows.Count : Dim count As Integer
                 Dim arraList As New ArrayList, collFj As New ArrayList, collCy As New ArrayList
@@ -808,7 +808,7 @@ label_1:
               Beep() : MeNet.mnuText.Text = "至少要二个字符！"
             Else
               sql = "select CM,FJ,CY from " & StrTable & " where (instr(CM,'" & SqlStr(strKey) & "') > 0)"
-              bR = DataSeek(strData, StrTable, sql)
+              bR = ModSub.DataSeek(strData, StrTable, sql)
               If bR Then
                 If bR Then
                   DrawSpaceGrid(50, False) : shCnt = MdbTable.Rows.Count
@@ -947,7 +947,7 @@ labEnd:
     Dim sql As String, bR As Boolean, strData As String
     sql = "select * from hyzj where (instr(ZJ,'" & SqlStr(word.cm) & "' ) > 0 )"
     strData = DirPath & "data\hyzj.mdb" : Dim strTable As String = "hyzj"
-    bR = DataSeek(strData, strTable, sql)
+    bR = ModSub.DataSeek(strData, strTable, sql)
     If bR Then
       Dim lCount As Short, lRandom As Short
       Dim rtStr As String : lCount = MdbTable.Rows.Count
