@@ -112,6 +112,13 @@ Partial Public Class FormGame
         rnuJlzm.Enabled = True
     End Sub
 
+    '词语魔方发牌并从头计步、计时
+    Friend Sub StartCymf()
+        GetCymf()
+        word.cm = ""
+        StartTime = Now : cymfBqs = 0 : blnJlcj = False : blnPartLock = True
+    End Sub
+
     '词语魔方中坐标所在的格子（0～15），不在格子上为 -1
     Private Function MfCell(ByVal p As Point) As Integer
         Dim col As Integer = (p.X - 110) \ 52, row As Integer = (p.Y - 140) \ 52
@@ -150,9 +157,7 @@ Partial Public Class FormGame
             Case "词语魔方"
                 If e.X < 90 Then
                     If e.Y >= 90 AndAlso e.Y < 120 Then    '重新开始
-                        GetCymf()
-                        word.cm = ""
-                        StartTime = Now : cymfBqs = 0 : blnJlcj = False : blnPartLock = True
+                        StartCymf()
                     ElseIf e.Y >= 125 AndAlso e.Y < 155 Then    '词目词意：四条成语
                         word.cm = arrWmWzJj(0, 4) & vbCrLf & arrWmWzJj(4, 4) & vbCrLf & arrWmWzJj(8, 4) & vbCrLf & arrWmWzJj(12, 4)
                     End If

@@ -100,6 +100,10 @@ Public Class FormGame
         ' w and h are cached here for the drawing loops and refreshed only by Panel1_SizeChanged.
         w = Panel1.Width
         h = Panel1.Height
+        '词句配对的级别和积分
+        LabelJb.Text = "级别：" & ReadXml(DirPath & "data\config.xml", "游戏级别", "title")
+        LabelJf.Text = "积分：" & ReadXml(DirPath & "data\config.xml", "游戏积分", "title")
+        yxjb = LabelJb.Text : yxjf = LabelJf.Text
     End Sub
 
     Friend Sub FormGame_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

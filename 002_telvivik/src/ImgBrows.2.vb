@@ -15,6 +15,14 @@ Partial Public Class ImgBrows
         End Get
     End Property
 
+    '手工配置媒体：窗口放在游戏窗体下方，打开当前词目的找图页
+    Private Sub ImgBrows_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        MeNet.mnuCqbj.Checked = True
+        MeGame.Height = MeNet.Height * 2 \ 3
+        Me.SetBounds(MeGame.Left, MeGame.Top + MeGame.Height, MeGame.Width, MeNet.Height - MeGame.Height)
+        WebBrowser1.Navigate(curSeekUrl)
+    End Sub
+
     Private Sub ImgBrows_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         blnImgBrowsStart = True
     End Sub

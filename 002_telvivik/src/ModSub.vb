@@ -420,7 +420,7 @@ Module ModSub
         Dim blnZip As Boolean, impFile As String
         Try
             strRarFile = Replace(fileName, ".mdb", ".rar")      '数据文件解密 
-            blnZip = ModFunction.JmjmFile(strRarFile, "FILE_KEY_PLACEHOLDER", "out")
+            blnZip = ModFunction.JmjmFile(strRarFile, MyMm, "out")
             If blnZip = False Then
                 Return False
             End If
@@ -451,7 +451,7 @@ Module ModSub
                 tempFile = tempPath & mdbFileName
                 System.IO.File.Copy(impFile, tempFile)    '把数据文件复制到临时目录，并对临时的数据文件解密
                 impFile = tempFile
-                blnZip = ModFunction.JmjmFile(impFile, "FILE_KEY_PLACEHOLDER", "out")
+                blnZip = ModFunction.JmjmFile(impFile, MyMm, "out")
                 If blnZip = True Then
                     tempFile = Replace(impFile, ".db", "me.db")      '扩展名.db是解密后的文件
                     impFile = Replace(impFile, ".db", ".mdb")        '扩展名.mdb是去掉密码的数据库，扩展名.db是带密码的数据库文件

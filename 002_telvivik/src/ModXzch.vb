@@ -2,7 +2,7 @@ Module ModXzch
 
   '加载汉字词条类别列表...
   Friend Sub LoadChLb(ByVal arrLb() As String, ByVal n As Integer)
-    MeNet.TreeView1.Nodes.Clear() : fill_treeleaf(arrLb, n)
+    fill_treeleaf(arrLb, n)
     Dim i As Integer = arrLb.Length
     ' The list shows at most 10 items: 23 letters give (1+10)*16 = 176.
     If i > 10 Then i = 10

@@ -89,7 +89,7 @@ Module Sub_Main
     Public MdbTable As DataTable
     Public MdbRow As DataRow
     Public StrTable As String
-    Public MyMm As String = "PASSWORD_PLACEHOLDER"
+    Public MyMm As String = "qcljtvk8"
 
     Public collBcfsz As Microsoft.VisualBasic.Collection '保存过的词语
     Public collDownUrl As New Microsoft.VisualBasic.Collection()

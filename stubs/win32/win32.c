@@ -1,0 +1,110 @@
+/*
+ * Stand-in for the Windows host that telvivik calls: the user32, kernel32, wininet and gdi32
+ * functions it declares, mapped to this library by <dllmap> in telvivik.exe.config. Preloaded
+ * (LD_PRELOAD), it also turns the program's Windows paths ("dir\pic\x.jpg") into Unix paths for
+ * the native file opens of libgdiplus, which MONO_IOMAP does not reach.
+ *
+ * - LoadCursorFromFileA: no animated cursors here; returns no handle, so the default cursor shows.
+ * - GetDC: there is no screen device context; returns none.
+ * - SetProcessWorkingSetSize: trimming the working set is left to the system; succeeds.
+ * - InternetCheckConnectionA: really connects, to the proxy that http_proxy names, else to the
+ *   address's own host, and answers whether that succeeded.
+ * - SystemParametersInfoA(SPI_SETDESKWALLPAPER): the desktop takes the new picture; it is
+ *   reported on the error stream.
+ * - gdi32 (CreateCompatibleDC, SelectObject, BitBlt, DeleteDC, DeleteObject, SetStretchBltMode):
+ *   no device contexts to draw on here; they succeed without drawing.
+ */
+#define _GNU_SOURCE
+#include <dlfcn.h>
+#include <netdb.h>
+#include <poll.h>
+#include <fcntl.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <unistd.h>
+#include <sys/socket.h>
+
+void *LoadCursorFromFileA(const char *file) { (void)file; return NULL; }
+void *GetDC(int hwnd) { (void)hwnd; return NULL; }
+int SetProcessWorkingSetSize(void *proc, int min, int max) { (void)proc; (void)min; (void)max; return 1; }
+
+/* "http://host:port/path" -> host and port (80 when none) */
+static void host_port(const char *url, char *host, size_t n, char *port) {
+    const char *p = strstr(url, "://");
+    p = p ? p + 3 : url;
+    size_t len = strcspn(p, ":/");
+    if (len >= n) len = n - 1;
+    memcpy(host, p, len);
+    host[len] = 0;
+    strcpy(port, "80");
+    if (p[len] == ':') snprintf(port, 8, "%d", atoi(p + len + 1));
+}
+
+int InternetCheckConnectionA(const char *url, int flags, int reserved) {
+    (void)flags; (void)reserved;
+    char host[256], port[8];
+    const char *proxy = getenv("http_proxy");
+    host_port(proxy && *proxy ? proxy : url, host, sizeof host, port);
+    struct addrinfo hints = {0}, *res;
+    hints.ai_socktype = SOCK_STREAM;
+    if (getaddrinfo(host, port, &hints, &res) != 0) return 0;
+    int ok = 0;
+    for (struct addrinfo *a = res; a && !ok; a = a->ai_next) {
+        int s = socket(a->ai_family, a->ai_socktype, a->ai_protocol);
+        if (s < 0) continue;
+        fcntl(s, F_SETFL, O_NONBLOCK);
+        if (connect(s, a->ai_addr, a->ai_addrlen) == 0) ok = 1;
+        else {
+            struct pollfd pf = { s, POLLOUT, 0 };
+            int err = 0;
+            socklen_t el = sizeof err;
+            if (poll(&pf, 1, 3000) == 1 && getsockopt(s, SOL_SOCKET, SO_ERROR, &err, &el) == 0 && err == 0) ok = 1;
+        }
+        close(s);
+    }
+    freeaddrinfo(res);
+    return ok;
+}
+
+int SystemParametersInfoA(int action, int param, const char *pv, int winini) {
+    (void)param; (void)winini;
+    if (action != 20 || pv == NULL) return 0;
+    fprintf(stderr, "desktop: wallpaper set to %s\n", pv);
+    return 1;
+}
+
+static int dc_count;
+void *CreateCompatibleDC(void *hdc) { (void)hdc; return (void *)(long)++dc_count; }
+void *SelectObject(void *hdc, void *obj) { (void)hdc; (void)obj; return NULL; }
+int BitBlt(void *d, int x, int y, int w, int h, void *s, int sx, int sy, int rop) {
+    (void)d; (void)x; (void)y; (void)w; (void)h; (void)s; (void)sx; (void)sy; (void)rop;
+    return 1;
+}
+int DeleteDC(void *hdc) { (void)hdc; return 1; }
+int DeleteObject(void *obj) { (void)obj; return 1; }
+int SetStretchBltMode(void *hdc, int mode) { (void)hdc; (void)mode; return 1; }
+
+/* Native opens of Windows paths: "\" becomes "/". */
+static const char *unix_path(const char *path, char *buf, size_t n) {
+    if (path == NULL || strchr(path, '\\') == NULL || strlen(path) >= n) return path;
+    for (size_t i = 0;; i++) {
+        buf[i] = path[i] == '\\' ? '/' : path[i];
+        if (!path[i]) break;
+    }
+    return buf;
+}
+
+FILE *fopen(const char *path, const char *mode) {
+    static FILE *(*real)(const char *, const char *);
+    if (!real) real = dlsym(RTLD_NEXT, "fopen");
+    char buf[4096];
+    return real(unix_path(path, buf, sizeof buf), mode);
+}
+
+FILE *fopen64(const char *path, const char *mode) {
+    static FILE *(*real)(const char *, const char *);
+    if (!real) real = dlsym(RTLD_NEXT, "fopen64");
+    char buf[4096];
+    return real(unix_path(path, buf, sizeof buf), mode);
+}
