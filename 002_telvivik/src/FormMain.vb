@@ -45,6 +45,8 @@ Public Class FormMain
         MeNet.mnuZdlz.Checked = (ReadXml(cfg, "hfck", "title") = "True")
         MeNet.mnuZdbfsy.Checked = (ReadXml(cfg, "hyzj", "title") = "True")
         MeNet.Show()
+        'Mono 装入主窗口时把菜单栏中输入框的宽度排成了 0，输入框里的文字便看不见
+        MeNet.mnuText.TextBox.Width = MeNet.mnuText.Width
         FormNet.blnStart = True
         If ReadXml(cfg, "是否多媒体", "title") = "True" Then MeNet.mnuSz_dmt.PerformClick()
     End Sub
