@@ -1,61 +1,155 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Threading
+Imports telvivik
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' 测试都在 build.sh 生成的运行目录 run 的一份副本中进行：程序自己的启动窗体 FormMain
-''' 完成启动并显示主窗口 MeNet，之后像用户一样选结点、输入、点击。
+''' 程序在一份运行目录（build.sh 生成的 run）的副本中由它自己的 main 启动，运行在自己的界面线程上；
+''' 测试像用户一样选结点、输入、点击，都交给界面线程执行，弹出的消息框由 Answer 记下并回答。
 ''' </summary>
 Public Module Program
     Public ReadOnly Top As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
-    Private blnStarted As Boolean
+    Public RunDir As String
+    Private uiThread As Thread
 
-    '运行目录的新副本，程序从这里启动
+    '启动程序，整个测试运行中只启动一次
     Public Sub StartProgram()
-        If blnStarted Then Exit Sub
-        blnStarted = True
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "telvivik-test-" & Guid.NewGuid.ToString("N"))
-        For Each d As String In {"data", "pic", "image", "tempImg", "desktop"}
-            Directory.CreateDirectory(Path.Combine(dir, d))
-            If Directory.Exists(Path.Combine(Top, "run", d)) Then
-                For Each f As String In Directory.GetFiles(Path.Combine(Top, "run", d))
-                    File.Copy(f, Path.Combine(dir, d, Path.GetFileName(f)))
-                Next
-            End If
-        Next
-        Directory.SetCurrentDirectory(dir)
-        telvivik.DirPath = dir & "\"
-        Dim f0 As New telvivik.FormMain
-        f0.Show()
-        Application.DoEvents()
+        If uiThread IsNot Nothing Then Exit Sub
+        RunDir = CopyRun()
+        Directory.SetCurrentDirectory(RunDir)
+        uiThread = New Thread(AddressOf Sub_Main.main)
+        uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.IsBackground = True
+        uiThread.Start()
+        Dim t As Date = Now
+        Do Until FormNet.blnStart
+            If (Now - t).TotalSeconds > 60 Then Throw New TimeoutException("program did not start")
+            Thread.Sleep(100)
+        Loop
+        Idle()
     End Sub
 
-    '引发控件的 Click，与用户点击相同
+    '运行目录的副本，各测试在其中读写数据
+    Public Function CopyRun() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "telvivik-" & Guid.NewGuid.ToString("N"))
+        For Each d As String In {"data", "pic", "image", "tempImg"}
+            Directory.CreateDirectory(Path.Combine(dir, d))
+            For Each f As String In Directory.GetFiles(Path.Combine(Top, "run", d))
+                File.Copy(f, Path.Combine(dir, d, Path.GetFileName(f)))
+            Next
+        Next
+        Return dir
+    End Function
+
+    '在界面线程上执行
+    Public Sub Ui(ByVal action As Action)
+        MeNet.Invoke(action)
+        Idle()
+    End Sub
+
+    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Dim r As T = CType(MeNet.Invoke(f), T)
+        Idle()
+        Return r
+    End Function
+
+    '等界面线程处理完已排队的消息
+    Public Sub Idle()
+        MeNet.Invoke(New Action(Sub() Application.DoEvents()))
+    End Sub
+
+    '用户点击一个控件
     Public Sub Click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Application.DoEvents()
+        Ui(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty}))
     End Sub
 
     '选中树上按路径给出的结点，如 "字数\4字"
     Public Sub SelectNode(ByVal fullPath As String)
-        Dim nodes As TreeNodeCollection = telvivik.MeNet.TreeView1.Nodes, nd As TreeNode = Nothing
-        For Each part As String In fullPath.Split("\"c)
-            nd = nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
-            nodes = nd.Nodes
-        Next
-        telvivik.MeNet.TreeView1.SelectedNode = nd
-        Application.DoEvents()
+        Ui(Sub()
+               Dim nodes As TreeNodeCollection = MeNet.TreeView1.Nodes, nd As TreeNode = Nothing
+               For Each part As String In fullPath.Split("\"c)
+                   nd = nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
+                   nodes = nd.Nodes
+               Next
+               MeNet.TreeView1.SelectedNode = nd
+           End Sub)
+    End Sub
+
+    '在输入框中输入并搜索
+    Public Sub Search(ByVal text As String)
+        Ui(Sub() MeNet.mnuText.Text = text)
+        Click(MeNet.LabSeek)
+    End Sub
+
+    '点击表格中的一个词目
+    Public Sub ClickWord(ByVal cm As String)
+        Ui(Sub()
+               For Each r As DataGridViewRow In MeNet.DataGridView1.Rows
+                   For Each c As DataGridViewCell In r.Cells
+                       If CStr(c.Value) = cm Then
+                           MeNet.DataGridView1.CurrentCell = c
+                           FormNet.DataGridView1_CellContentClick(MeNet.DataGridView1, New DataGridViewCellEventArgs(c.ColumnIndex, c.RowIndex))
+                           Exit Sub
+                       End If
+                   Next
+               Next
+               Throw New ArgumentException(cm & " is not in the grid")
+           End Sub)
     End Sub
 
     '表格中的全部词目
     Public Function GridWords() As List(Of String)
-        Dim l As New List(Of String)
-        For Each r As DataGridViewRow In telvivik.MeNet.DataGridView1.Rows
-            For Each c As DataGridViewCell In r.Cells
-                If CStr(c.Value) <> "" Then l.Add(CStr(c.Value))
-            Next
-        Next
-        Return l
+        Return Ui(Function()
+                      Dim l As New List(Of String)
+                      For Each r As DataGridViewRow In MeNet.DataGridView1.Rows
+                          For Each c As DataGridViewCell In r.Cells
+                              If CStr(c.Value) <> "" Then l.Add(CStr(c.Value))
+                          Next
+                      Next
+                      Return l
+                  End Function)
+    End Function
+
+    ''' <summary>
+    ''' 执行 action，其间弹出的消息框以 result 回答；返回消息框的文字（没有弹出时为 Nothing）。
+    ''' </summary>
+    Public Function Answer(ByVal action As Action, Optional ByVal result As DialogResult = DialogResult.OK) As String
+        Dim text As String = Nothing
+        Dim done As Boolean
+        Dim watcher As New Thread(Sub()
+                                      Do Until done
+                                          Thread.Sleep(100)
+                                          MeNet.BeginInvoke(New Action(Sub()
+                                                                           If done Then Exit Sub
+                                                                           For Each f As Form In Application.OpenForms
+                                                                               If f.GetType().Name.Contains("MessageBox") Then
+                                                                                   text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                                                                   f.DialogResult = result
+                                                                                   Exit For
+                                                                               End If
+                                                                           Next
+                                                                       End Sub))
+                                      Loop
+                                  End Sub)
+        watcher.IsBackground = True
+        watcher.Start()
+        Try
+            Ui(action)
+        Finally
+            done = True
+        End Try
+        Return text
+    End Function
+
+    '等待条件成立（后台线程完成的工作），最多 seconds 秒
+    Public Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 20) As Boolean
+        Dim t As Date = Now
+        Do Until Ui(cond)
+            If (Now - t).TotalSeconds > seconds Then Return False
+            Thread.Sleep(100)
+        Loop
+        Return True
     End Function
 End Module
