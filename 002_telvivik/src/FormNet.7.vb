@@ -39,7 +39,7 @@ Partial Public Class FormNet
 
     Private Sub mnuZdlz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZdlz.Click
         Dim bln As Boolean
-        Dim strCheck As Boolean = mnuZdqj.Checked
+        Dim strCheck As Boolean = mnuZdlz.Checked
         bln = ModifyXml(DirPath & "data\config.xml", "hfck", "title", CStr(strCheck))
         If bln = True Then
             mnuText.Text = "设置成功！"

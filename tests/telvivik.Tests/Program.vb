@@ -17,6 +17,8 @@ Public Module Program
     '启动程序，整个测试运行中只启动一次
     Public Sub StartProgram()
         If uiThread IsNot Nothing Then Exit Sub
+        '与 telvivik.exe.config 的 connectionManagement 相同
+        Net.ServicePointManager.DefaultConnectionLimit = 100
         RunDir = CopyRun()
         Directory.SetCurrentDirectory(RunDir)
         uiThread = New Thread(AddressOf Sub_Main.main)

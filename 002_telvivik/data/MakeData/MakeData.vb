@@ -51,7 +51,7 @@ Module MakeData
         Seal(cn, "hyzj")
 
         '图片列表：imgb.txt 压缩后加密为 imgb.rar
-        File.Copy(src & "imgb.txt", DirPath & "data\imgb.txt", True)
+        File.WriteAllText(DirPath & "data\imgb.txt", File.ReadAllText(src & "imgb.txt"), Text.Encoding.GetEncoding("gb2312"))
         ClsZip.ZipFile(DirPath & "data\imgb.txt", DirPath & "data\imgb.zip")
         JmjmFile(DirPath & "data\imgb.zip", MyMm, "in")
         Replace(DirPath & "data\imgbmi.zip", DirPath & "data\imgb.rar")
@@ -72,7 +72,8 @@ Module MakeData
             backImgBdPath = DirPath & "tempImg\" & word.ID & ".png"
             telvivik.My.Resources.csfg.Save(backImgBdPath, Drawing.Imaging.ImageFormat.Png)
             foreImgBdPath = Nothing : Bjdhzs = 1 : backMoveWay = "原地不动" : foreMoveWay = "原地不动"
-            fx = 300 : fy = 200 : fw = 100 : fh = 70 : musicFile = "" : partName = If(cm.Contains("花"), "flower", "粒子")
+            fx = 300 : fy = 200 : fw = 100 : fh = 70 : partName = If(cm.Contains("花"), "flower", "粒子")
+            musicFile = If(cm = "高兴", "http://www.sample-host.example/telvivik/music_sx/儿歌-01.mp3", "")
             imgToXml()
             File.Delete(backImgBdPath)
         Next

@@ -1,0 +1,130 @@
+Imports System.IO
+Imports Microsoft.Win32
+Imports telvivik
+
+'T10–T14：多媒体模式、手工配置媒体、声音、设置、收藏到桌面
+Public Class MediaTests
+    Public Sub New()
+        StartProgram()
+    End Sub
+
+    Private Sub Multimedia(ByVal blnOn As Boolean)
+        If Ui(Function() MeNet.mnuSz_dmt.Checked) <> blnOn Then Ui(Sub() MeNet.mnuSz_dmt.PerformClick())
+    End Sub
+
+    Private Function Tif() As String
+        Return DirPath & "image\" & word.ID & ".tif"
+    End Function
+
+    <Fact>
+    Public Sub MultimediaScene()
+        SelectNode("字数\4字")
+        Multimedia(True)
+        Assert.True(blnDmtms)
+        Assert.True(Ui(Function() MeGame.Visible))
+        Assert.Equal("True", ReadXml(DirPath & "data\config.xml", "是否多媒体", "title"))
+        '图片列表中的词目：背景从网上取来，粒子按字选
+        ClickWord("月明星稀")
+        Assert.True(WaitFor(Function() backImg IsNot Nothing AndAlso File.Exists(DirPath & "tempImg\" & word.ID & ".jpg")))
+        Assert.Equal("fire", partName)
+        Assert.True(arrPartImg.Length > 1)
+        '已保存的场景
+        ClickWord("春暖花开")
+        Assert.Equal("flower", partName)
+        Assert.NotNull(backImg)
+        Assert.True(Ui(Function() MeNet.mnuDele.Enabled))
+        Multimedia(False)
+        Assert.False(blnDmtms)
+        Assert.True(MeGame.IsDisposed)
+        Assert.Equal("文本模式！", MeNet.mnuText.Text)
+        Assert.Equal("False", ReadXml(DirPath & "data\config.xml", "是否多媒体", "title"))
+    End Sub
+
+    <Fact>
+    Public Sub ManualConfiguration()
+        SelectNode("字数\4字")
+        Multimedia(True)
+        ClickWord("山清水秀")
+        Assert.True(WaitFor(Function() File.Exists(backImgBdPath)))
+        Ui(Sub() MeNet.mnuCqbj.PerformClick())
+        Assert.True(Ui(Function() MeImg.Visible))
+        Ui(Sub() MeImg.mnuZwhc.PerformClick())
+        Assert.Contains("imageslt/BJZHC_春暖花开-百花齐放.jpg", File.ReadAllText(DirPath & "data\tphtm.htm"))
+        Ui(Sub() MeImg.mnuComb.Text = "自左向右")
+        Ui(Sub() MeImg.mnuComb2.Text = "下雪")
+        Assert.Equal("snow", partName)
+        Ui(Sub() MeImg.mnuSyl.PerformClick())
+        Assert.Equal("当前无音乐！", MeNet.mnuText.Text)
+        Assert.Equal("因故不能上传!", Answer(Sub() MeImg.mnuUp.PerformClick()))
+        Ui(Sub() MeImg.mnuPzgx.PerformClick())
+        Assert.Equal("更新成功！", MeNet.mnuText.Text)
+        Assert.True(File.Exists(Tif()))
+        Ui(Sub() MeImg.mnuClose.PerformClick())
+        Assert.True(MeImg.IsDisposed)
+        '再次点击时从保存的场景恢复
+        ClickWord("月明星稀")
+        ClickWord("山清水秀")
+        Assert.Equal("自左向右", backMoveWay)
+        Assert.Equal("snow", partName)
+        Assert.Equal("您真的要删除当前词目的媒体配置文件吗？", Answer(Sub() MeNet.mnuDele.PerformClick(), DialogResult.No))
+        Assert.True(File.Exists(Tif()))
+        Answer(Sub() MeNet.mnuDele.PerformClick(), DialogResult.Yes)
+        Assert.Equal("删除成功！", MeNet.mnuText.Text)
+        Assert.False(File.Exists(Tif()))
+        Multimedia(False)
+    End Sub
+
+    <Fact>
+    Public Sub PlayAndStopSound()
+        SelectNode("字数\2字")
+        Multimedia(True)
+        ClickWord("高兴")
+        Assert.True(Ui(Function() MeNet.LabelSy.Enabled))
+        Click(MeNet.LabelSy)
+        Assert.Equal("http://www.sample-host.example/telvivik/music_sx/儿歌-01.mp3", MyPlay.URL)
+        Click(MeNet.LabelZy)
+        Assert.Equal("", MyPlay.URL)
+        Multimedia(False)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAreSavedAndReadAtStart()
+        Dim cfg As String = DirPath & "data\config.xml"
+        For Each m As ToolStripMenuItem In {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+            Dim was As Boolean = m.Checked
+            Ui(Sub() m.PerformClick())
+            Assert.Equal("设置成功！", MeNet.mnuText.Text)
+            Assert.Equal(Not was, m.Checked)
+        Next
+        Assert.Equal(CStr(MeNet.mnuZdlz.Checked), ReadXml(cfg, "hfck", "title"))
+        Dim saved() As Boolean = {MeNet.mnuSz_Save.Checked, MeNet.mnuSz_Bzyx.Checked, MeNet.mnuZdqj.Checked, MeNet.mnuZdlz.Checked, MeNet.mnuZdbfsy.Checked}
+        '下次启动时由启动窗体读回
+        Ui(Sub()
+               For Each m As ToolStripMenuItem In {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+                   m.Checked = False
+               Next
+               Dim f As New FormMain
+               f.Show()
+           End Sub)
+        Assert.Equal(saved, {MeNet.mnuSz_Save.Checked, MeNet.mnuSz_Bzyx.Checked, MeNet.mnuZdqj.Checked, MeNet.mnuZdlz.Checked, MeNet.mnuZdbfsy.Checked})
+        For Each m As ToolStripMenuItem In {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+            Ui(Sub() m.PerformClick())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FavouritesToDesktop()
+        Dim scb As String = DirPath & "data\scb.txt"
+        If File.Exists(scb) Then File.Delete(scb)
+        Dim wall As String = CStr(Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("Wallpaper"))
+        Dim wallNew As String = Path.ChangeExtension(wall, Nothing) & "_new.bmp"
+        If File.Exists(wallNew) Then File.Delete(wallNew)
+        SelectNode("字数\2字")
+        ClickWord("高兴")
+        Ui(Sub() MeNet.mnuSc.PerformClick())
+        Assert.Equal({"高兴"}, File.ReadAllLines(scb, Text.Encoding.GetEncoding("gb2312")))
+        Assert.True(File.Exists(wallNew))
+        Ui(Sub() MeNet.mnuSc.PerformClick())
+        Assert.Equal("词目雷同！", MeNet.mnuText.Text)
+    End Sub
+End Class
