@@ -14,3 +14,8 @@ gcc -shared -fPIC -O2 -Wall -o run/libwin32.so stubs/win32/win32.c -ldl
 # the new program the update server hands out
 cp run/telvivik.exe stubs/web/updates.example/telvivik/telvivik.txt
 MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" mono 002_telvivik/data/MakeData/bin/Debug/net48/MakeData.exe "$top/002_telvivik/data" "$top/run"
+# the tests run the program with the stand-ins, as stubs/run.sh does
+stubs/web.sh
+stubs/desktop.sh
+http_proxy=http://127.0.0.1:8118 MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" LD_LIBRARY_PATH="$top/run" \
+    FONTCONFIG_FILE="$top/stubs/fonts.conf" dotnet test -nologo tests/telvivik.Tests

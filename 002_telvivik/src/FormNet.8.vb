@@ -60,7 +60,7 @@ Partial Public Class FormNet
         If nd.Text <> "词语魔方" AndAlso mnuSz_dmt.Checked Then mnuSz_dmt.PerformClick()
         Dim strGame As String = If(nd.Parent.Text = "词语接龙", "词语接龙", nd.Text)
         If strGame = "词语接龙" OrElse strGame = "词语魔方" Then
-            If Not GetArrData(arrSzcy, DirPath & "data\hzck.mdb", "hzck", "select ID,YM,CM from hzck where (len(CM)=4 and instr(CM,'，')=0)") Then Exit Sub
+            If Not GetArrData(arrSzcy, DirPath & "data\hzck.mdb", "hzck", "select CM from hzck where (len(CM)=4 and instr(CM,'，')=0)") Then Exit Sub
         End If
         mnuText.Text = ""
         ShowGame(strGame)

@@ -274,7 +274,7 @@ labEnd:
     Dim Ari1 As Integer, arKify As Integer
     Dim Ari2 As Integer, Ari3 As Integer, Gb1 As Boolean, Ari5 As Integer
     For Ari1 = index To index1
-      Nstr = arrSzcySz(Ari1) : Nzjsl += 1 : If Nstr <> strK Then Exit For
+      Nstr = arrSzcySz(Ari1) : If Nstr <> strK Then Exit For Else Nzjsl += 1
     Next Ari1
     ' Picks random entries from that range and stops at the first one whose last character is in
     ' collBcfsz. If none qualifies after Nzjsl tries, the last pick is used anyway.

@@ -75,6 +75,7 @@ Public Module Program
                    nd = nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
                    nodes = nd.Nodes
                Next
+               MeNet.TreeView1.SelectedNode = Nothing
                MeNet.TreeView1.SelectedNode = nd
            End Sub)
     End Sub
