@@ -12,6 +12,7 @@ mkdir -p run
 cp -r 002_telvivik/src/bin/Debug/net48/. 001_telvivikGx/src/bin/Debug/net48/. run/
 gcc -shared -fPIC -O2 -Wall -o run/libwin32.so stubs/win32/win32.c -ldl
 # the new program the update server hands out
+mkdir -p stubs/web/updates.example/telvivik
 cp run/telvivik.exe stubs/web/updates.example/telvivik/telvivik.txt
 MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" mono 002_telvivik/data/MakeData/bin/Debug/net48/MakeData.exe "$top/002_telvivik/data" "$top/run"
 # the tests run the program with the stand-ins, as stubs/run.sh does
