@@ -463,8 +463,9 @@ Public Class FormGame
     End Sub
 
     Private Sub CheckBox2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
-        ' Nothing has been revealed until shrMjNo is above 0.
-        If shrMjNo <= 0 Then Exit Sub
+        ' Nothing has been revealed until shrMjNo is above 0. 词句竞猜 also counts its blinks in
+        ' shrMjNo (up to 20), and a new game form checks CheckBox2 while it is built.
+        If shrMjNo <= 0 OrElse shrMjNo > 10 Then Exit Sub
         Dim onFontSize As SizeF = GetWordSize(arrMj(shrMjNo - 1, 0), New Font("隶书", 50))
         Dim x As Short = (Panel1.Width - onFontSize.Width) / 2
         If CheckBox2.Checked Then

@@ -126,6 +126,15 @@ Public Class GameTests
     End Sub
 
     <Fact>
+    Public Sub NewGameWindowAfterGuessing()
+        SelectNode("娱乐\词句竞猜")
+        FormGame.shrMjNo = 15
+        Ui(Sub() MeGame.Close())
+        SelectNode("娱乐\词句配对")
+        Assert.True(Ui(Function() MeGame.Visible))
+    End Sub
+
+    <Fact>
     Public Sub MagicCube()
         SelectNode("娱乐\词语魔方")
         Assert.Equal("词语魔方", MeGame.Text)
