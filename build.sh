@@ -6,6 +6,8 @@ top=$(cd "$(dirname "$0")" && pwd)
 cd "$top"
 dotnet build -nologo -v q 001_telvivikGx/src/telvivikGx.vbproj
 dotnet build -nologo -v q 002_telvivik/data/MakeData/MakeData.vbproj
+# the tests are built before http_proxy points at the web stand-in, which serves no packages
+dotnet build -nologo -v q tests/telvivik.Tests
 stubs/web.sh stop
 rm -rf run
 mkdir -p run
@@ -19,4 +21,4 @@ MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" mono 002_telvivik/data/MakeData
 stubs/web.sh
 stubs/desktop.sh
 http_proxy=http://127.0.0.1:8118 MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" LD_LIBRARY_PATH="$top/run" \
-    FONTCONFIG_FILE="$top/stubs/fonts.conf" dotnet test -nologo tests/telvivik.Tests
+    FONTCONFIG_FILE="$top/stubs/fonts.conf" dotnet test -nologo --no-build tests/telvivik.Tests

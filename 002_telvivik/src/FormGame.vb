@@ -95,6 +95,8 @@ Public Class FormGame
             .rnuJlzm.Enabled = False
             .Width = 4 * (SW - MeNet.Width) / 5
             .Height = MeNet.Height
+            'Mono 在 Load 之后才按 StartPosition 居中，会覆盖这里设的位置
+            .StartPosition = FormStartPosition.Manual
             .Location = New Point(MeNet.Left + MeNet.Width, MeNet.Top)
         End With
         ' w and h are cached here for the drawing loops and refreshed only by Panel1_SizeChanged.

@@ -44,6 +44,7 @@ Partial Public Class FormNet
         LabelWj.Parent = LabelFgt
         LabelWj.Top = 0
 
+        Me.StartPosition = FormStartPosition.Manual
         Me.Top = 0
         Me.Left = 0
         ' The window is given two thirds of SH.
