@@ -2,7 +2,9 @@
  * Stand-in for the Windows host that telvivik calls: the user32, kernel32, wininet and gdi32
  * functions it declares, mapped to this library by <dllmap> in telvivik.exe.config. Preloaded
  * (LD_PRELOAD), it also turns the program's Windows paths ("dir\pic\x.jpg") into Unix paths for
- * the native file opens of libgdiplus, which MONO_IOMAP does not reach.
+ * the native file opens of libgdiplus, which MONO_IOMAP does not reach, and for the program path
+ * the runtime is given when the updater starts "dir\telvivik.exe" (the runtime takes the
+ * program's folder and its .config from it).
  *
  * - LoadCursorFromFileA: no animated cursors here; returns no handle, so the default cursor shows.
  * - GetDC: there is no screen device context; returns none.
@@ -107,4 +109,20 @@ FILE *fopen64(const char *path, const char *mode) {
     if (!real) real = dlsym(RTLD_NEXT, "fopen64");
     char buf[4096];
     return real(unix_path(path, buf, sizeof buf), mode);
+}
+
+/* A program started with a Windows path: the path arguments that name a file become Unix paths. */
+int execve(const char *file, char *const argv[], char *const envp[]) {
+    static int (*real)(const char *, char *const[], char *const[]);
+    if (!real) real = dlsym(RTLD_NEXT, "execve");
+    int n = 0;
+    while (argv[n]) n++;
+    char **args = calloc(n + 1, sizeof *args), bufs[8][4096];
+    for (int i = 0; i < n; i++) {
+        const char *p = i < 8 ? unix_path(argv[i], bufs[i], sizeof bufs[i]) : argv[i];
+        args[i] = (char *)(p != argv[i] && access(p, F_OK) == 0 ? p : argv[i]);
+    }
+    int r = real(file, args, envp);
+    free(args);
+    return r;
 }
