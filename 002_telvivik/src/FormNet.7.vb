@@ -313,7 +313,9 @@ Partial Public Class FormNet
             ' furthest left. The number goes at y=0 and the word is drawn vertically below it at
             ' y=20.
             imgArea.grpDraw.DrawString(i.ToString, ffont, mysb, SW - (ffont.Size + 8) * i, 0)
-            imgArea.grpDraw.DrawString(CStr(MyDb(i)), ffont, mysb, SW - (ffont.Size + 8) * i, ffont.Size + 8, strFormat)
+            ' libgdiplus misplaces DirectionVertical text, so the characters are stacked one a line,
+            ' which draws the same upright column.
+            imgArea.grpDraw.DrawString(String.Join(Of Char)(vbLf, CStr(MyDb(i))), ffont, mysb, SW - (ffont.Size + 8) * i, ffont.Size + 8)
         Next
         ' Swap the four-character extension for "_new.bmp". For example, "C:\w\a.jpg" becomes
         ' "C:\w\a_new.bmp", which the "_new" check above relies on next time.

@@ -123,7 +123,11 @@ Public Class MediaTests
         ClickWord("高兴")
         Ui(Sub() MeNet.mnuSc.PerformClick())
         Assert.Equal({"高兴"}, File.ReadAllLines(scb, Text.Encoding.GetEncoding("gb2312")))
-        Assert.True(File.Exists(wallNew))
+        '词目竖写在编号之下
+        Using bmp As New Bitmap(wallNew)
+            Dim font As Color = ColorStringToColor(ReadXml(DirPath & "data\config.xml", "文字颜色", "title"), False)
+            Assert.Contains(Enumerable.Range(SW - 20, 20).SelectMany(Function(x) Enumerable.Range(20, 40).Select(Function(y) bmp.GetPixel(x, y).ToArgb())), Function(c) c = font.ToArgb())
+        End Using
         Ui(Sub() MeNet.mnuSc.PerformClick())
         Assert.Equal("词目雷同！", MeNet.mnuText.Text)
     End Sub
