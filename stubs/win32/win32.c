@@ -117,12 +117,14 @@ int execve(const char *file, char *const argv[], char *const envp[]) {
     if (!real) real = dlsym(RTLD_NEXT, "execve");
     int n = 0;
     while (argv[n]) n++;
-    char **args = calloc(n + 1, sizeof *args), bufs[8][4096];
+    char **args = calloc(n + 1, sizeof *args), buf[4096];
     for (int i = 0; i < n; i++) {
-        const char *p = i < 8 ? unix_path(argv[i], bufs[i], sizeof bufs[i]) : argv[i];
-        args[i] = (char *)(p != argv[i] && access(p, F_OK) == 0 ? p : argv[i]);
+        const char *p = unix_path(argv[i], buf, sizeof buf);
+        args[i] = p != argv[i] && access(p, F_OK) == 0 ? strdup(p) : argv[i];
     }
     int r = real(file, args, envp);
+    for (int i = 0; i < n; i++)
+        if (args[i] != argv[i]) free(args[i]);
     free(args);
     return r;
 }
