@@ -25,7 +25,7 @@ Public Class MediaTests
         Assert.Equal("True", ReadXml(DirPath & "data\config.xml", "是否多媒体", "title"))
         '图片列表中的词目：背景从网上取来，粒子按字选
         ClickWord("月明星稀")
-        Assert.True(WaitFor(Function() backImg IsNot Nothing AndAlso File.Exists(DirPath & "tempImg\" & word.ID & ".jpg")))
+        Assert.True(WaitFor(Function() Not blnBackLock AndAlso File.Exists(DirPath & "tempImg\" & word.ID & ".jpg")))
         Assert.Equal("fire", partName)
         Assert.True(arrPartImg.Length > 1)
         '已保存的场景
@@ -45,7 +45,7 @@ Public Class MediaTests
         SelectNode("字数\4字")
         Multimedia(True)
         ClickWord("山清水秀")
-        Assert.True(WaitFor(Function() File.Exists(backImgBdPath)))
+        Assert.True(WaitFor(Function() Not blnBackLock AndAlso File.Exists(backImgBdPath)))
         Ui(Sub() MeNet.mnuCqbj.PerformClick())
         Assert.True(Ui(Function() MeImg.Visible))
         Ui(Sub() MeImg.mnuZwhc.PerformClick())
