@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Reflection
-Imports Microsoft.Win32
 Imports telvivik
 
 'T15–T18：词语接龙、词句配对、词句竞猜、词语魔方，及它们所依的规则
@@ -37,9 +36,7 @@ Public Class GameTests
         Assert.True(cys.Length > 1)
         Assert.True(MeGame.rnuJlzm.Enabled)
         '接龙文字添加到桌面
-        Dim wall As String = CStr(Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("Wallpaper"))
-        Dim wallNew As String = Path.ChangeExtension(wall, Nothing) & "_new.bmp"
-        If File.Exists(wallNew) Then File.Delete(wallNew)
+        Dim wallNew As String = NewWallpaper()
         Ui(Sub() MeGame.rnuJlzm.PerformClick())
         Assert.True(File.Exists(wallNew))
         Search("香")
@@ -100,11 +97,10 @@ Public Class GameTests
     <InlineData(0, -2, "级别：幼儿园")>
     Public Sub ScoreBands(ByVal before As Single, ByVal change As Single, ByVal level As String)
         Dim jgf As MethodInfo = GetType(FormGame).GetMethod("JGf", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim yxjf As FieldInfo = GetType(FormGame).GetField("yxjf", BindingFlags.NonPublic Or BindingFlags.Instance)
-        yxjf.SetValue(MeGame, "积分：" & before)
+        GetType(FormGame).GetField("yxjf", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(MeGame, "积分：" & before)
         jgf.Invoke(MeGame, {change})
-        Assert.Equal("积分：" & (before + change), yxjf.GetValue(MeGame))
-        Assert.Equal(level, GetType(FormGame).GetField("yxjb", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(MeGame))
+        Assert.Equal("积分：" & (before + change), Field(Of String)("yxjf"))
+        Assert.Equal(level, Field(Of String)("yxjb"))
     End Sub
 
     <Fact>

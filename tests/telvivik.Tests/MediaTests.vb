@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 Imports telvivik
 
 'T10–T14：多媒体模式、手工配置媒体、声音、设置、收藏到桌面
@@ -90,24 +89,25 @@ Public Class MediaTests
     <Fact>
     Public Sub SettingsAreSavedAndReadAtStart()
         Dim cfg As String = DirPath & "data\config.xml"
-        For Each m As ToolStripMenuItem In {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+        Dim items() As ToolStripMenuItem = {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+        For Each m As ToolStripMenuItem In items
             Dim was As Boolean = m.Checked
             Ui(Sub() m.PerformClick())
             Assert.Equal("设置成功！", MeNet.mnuText.Text)
             Assert.Equal(Not was, m.Checked)
         Next
         Assert.Equal(CStr(MeNet.mnuZdlz.Checked), ReadXml(cfg, "hfck", "title"))
-        Dim saved() As Boolean = {MeNet.mnuSz_Save.Checked, MeNet.mnuSz_Bzyx.Checked, MeNet.mnuZdqj.Checked, MeNet.mnuZdlz.Checked, MeNet.mnuZdbfsy.Checked}
+        Dim saved() As Boolean = items.Select(Function(m) m.Checked).ToArray()
         '下次启动时由启动窗体读回
         Ui(Sub()
-               For Each m As ToolStripMenuItem In {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+               For Each m As ToolStripMenuItem In items
                    m.Checked = False
                Next
                Dim f As New FormMain
                f.Show()
            End Sub)
-        Assert.Equal(saved, {MeNet.mnuSz_Save.Checked, MeNet.mnuSz_Bzyx.Checked, MeNet.mnuZdqj.Checked, MeNet.mnuZdlz.Checked, MeNet.mnuZdbfsy.Checked})
-        For Each m As ToolStripMenuItem In {MeNet.mnuSz_Save, MeNet.mnuSz_Bzyx, MeNet.mnuZdqj, MeNet.mnuZdlz, MeNet.mnuZdbfsy}
+        Assert.Equal(saved, items.Select(Function(m) m.Checked))
+        For Each m As ToolStripMenuItem In items
             Ui(Sub() m.PerformClick())
         Next
     End Sub
@@ -116,9 +116,7 @@ Public Class MediaTests
     Public Sub FavouritesToDesktop()
         Dim scb As String = DirPath & "data\scb.txt"
         If File.Exists(scb) Then File.Delete(scb)
-        Dim wall As String = CStr(Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("Wallpaper"))
-        Dim wallNew As String = Path.ChangeExtension(wall, Nothing) & "_new.bmp"
-        If File.Exists(wallNew) Then File.Delete(wallNew)
+        Dim wallNew As String = NewWallpaper()
         SelectNode("字数\2字")
         ClickWord("高兴")
         Ui(Sub() MeNet.mnuSc.PerformClick())

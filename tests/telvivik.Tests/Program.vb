@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Microsoft.Win32
 Imports System.Reflection
 Imports System.Threading
 Imports telvivik
@@ -144,6 +145,14 @@ Public Module Program
             done = True
         End Try
         Return text
+    End Function
+
+    '桌面墙纸加上文字后存成的新图（先删去上次的），即 Wallpaper 去掉扩展名加 "_new.bmp"
+    Public Function NewWallpaper() As String
+        Dim wall As String = CStr(Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("Wallpaper"))
+        Dim wallNew As String = Path.ChangeExtension(wall, Nothing) & "_new.bmp"
+        If File.Exists(wallNew) Then File.Delete(wallNew)
+        Return wallNew
     End Function
 
     '等待条件成立（后台线程完成的工作），最多 seconds 秒
