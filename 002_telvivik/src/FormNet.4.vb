@@ -117,6 +117,12 @@ Loop2:  SeekImgRun = False : musicFile = Nothing
         word.cm = MeNet.DataGridView1.CurrentCell.Value
         strFont = "宋体" : myfont = New Font(strFont, 12)
         If blnDmtms Then word.size = GetWordSize(word.cm, myfont)
+        ' An English entry has no number: columns 1 and 2 of arrWmWzJj hold its FJ and CY.
+        If CxFs = "英语" Then
+            word.py = arrWmWzJj(jj, 1) : word.cy = arrWmWzJj(jj, 2) : intpy = 2
+            If Not blnReg Then word.cy = "词意因故未能显示！"
+            GoTo Loop5
+        End If
         ' From here on word.ID is the new entry, taken from column 0 of arrWmWzJj.
         word.ID = arrWmWzJj(jj, 0)
         MeNet.mnuText.Text = word.ID
@@ -190,9 +196,9 @@ Loop2:  SeekImgRun = False : musicFile = Nothing
             If Not blnReg Then word.cy = "词意因故未能显示！" : intpy = 2
         End If
         ' With three pieces and a font Height of 16, cyheight is 3 * 16 * 1.5 = 72.
-        word.cyheight = intpy * myfont.Height * 1.5
+Loop5:  word.cyheight = intpy * myfont.Height * 1.5
         MeNet.ProgressBar1.Value = 35
-        If MeNet.mnuSz_dmt.Checked = False Then
+        If MeNet.mnuSz_dmt.Checked = False OrElse CxFs = "英语" Then
             MeNet.ProgressBar1.Value = 50
             MeNet.RichTextBox1.ReadOnly = False
             MeNet.RichTextBox1.Text = ""

@@ -72,6 +72,14 @@ Public Class SearchTests
         SelectNode("英语\按中文")
         Search("的")
         Assert.Equal({"active", "happy", "glad", "sad"}, GridWords())
+        '英语词目显示单词及其 FJ；一行结果立即打开
+        Search("快乐")
+        Assert.Equal({"happy", "joy"}, GridWords())
+        Assert.Equal("happ_y" & vbCrLf & "happy" & vbCrLf & "词意因故未能显示！", Ui(Function() MeNet.RichTextBox1.Text))
+        SelectNode("英语\单词")
+        Search("act")
+        ClickWord("action")
+        Assert.StartsWith("act_ion" & vbCrLf & "action", Ui(Function() MeNet.RichTextBox1.Text))
     End Sub
 
     <Fact>
