@@ -35,7 +35,8 @@ Public Class Form1
             End
         End If
         Try
-            ' 备份原有文件，并将下载文件改名为要更新的文件
+            ' 备份原有文件（替换上次的备份），并将下载文件改名为要更新的文件
+            Call System.IO.File.Delete(DirPath & "telvivik.bak")
             Call Rename(exeFile, DirPath & "telvivik.bak")
             Call Rename(saveFile, exeFile)
         Catch ex As Exception

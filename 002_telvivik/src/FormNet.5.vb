@@ -414,15 +414,15 @@ br_Equal:
 
     End Sub
     Private Sub RadXk_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadXk.CheckedChanged
-        ' CheckedChanged also fires on uncheck, and only checking starts a rebuild. Unchecking at
-        ' the next step raises this event again, which then returns here.
+        ' CheckedChanged also fires on uncheck, and only checking starts a rebuild. Checking RadYk
+        ' at the next step unchecks this one and raises this event again, which then returns here.
         If RadXk.Checked = False Then Exit Sub
         '' 只有词目超过了60才可能存放在新库中
         Dim intSum As Integer
         intSum = arrWmWzJj.Length / 5
         If intSum <= 60 Then
             mnuText.Text = "词目数少无需到新库中搜索！"
-            RadXk.Checked = False
+            RadYk.Checked = True
             LabelGxjg.Enabled = False
             Exit Sub
         End If

@@ -19,7 +19,8 @@ Partial Public Class ImgBrows
     Private Sub ImgBrows_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         MeNet.mnuCqbj.Checked = True
         MeGame.Height = MeNet.Height * 2 \ 3
-        Me.SetBounds(MeGame.Left, MeGame.Top + MeGame.Height, MeGame.Width, MeNet.Height - MeGame.Height)
+        '窗口至少保持设计宽度，菜单条才能全部显示
+        Me.SetBounds(Math.Min(MeGame.Left, SW - Me.Width), MeGame.Top + MeGame.Height, Math.Max(MeGame.Width, Me.Width), MeNet.Height - MeGame.Height)
         WebBrowser1.Navigate(curSeekUrl)
     End Sub
 

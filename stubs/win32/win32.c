@@ -4,7 +4,7 @@
  * (LD_PRELOAD), it also turns the program's Windows paths ("dir\pic\x.jpg") into Unix paths for
  * the native file opens of libgdiplus, which MONO_IOMAP does not reach, and for the program path
  * the runtime is given when the updater starts "dir\telvivik.exe" (the runtime takes the
- * program's folder and its .config from it).
+ * program's folder and its .config from it); that program runs under its own name.
  *
  * - LoadCursorFromFileA: no animated cursors here; returns no handle, so the default cursor shows.
  * - GetDC: there is no screen device context; returns none.
@@ -111,19 +111,40 @@ FILE *fopen64(const char *path, const char *mode) {
     return real(unix_path(path, buf, sizeof buf), mode);
 }
 
-/* A program started with a Windows path: the path arguments that name a file become Unix paths. */
+/* "dir/x.exe" -> "dir/x", a copy of the runtime "file" (made when missing): Mono names a process
+   after the file it runs from, so the program gets its own name, as stubs/run.sh gives it. */
+static const char *own_runtime(const char *file, const char *exe, char *buf, size_t n) {
+    size_t len = strlen(exe);
+    if (len < 5 || len >= n || strcasecmp(exe + len - 4, ".exe") != 0) return file;
+    snprintf(buf, n, "%.*s", (int)(len - 4), exe);
+    if (access(buf, X_OK) == 0) return buf;
+    int in = open(file, O_RDONLY), out = open(buf, O_WRONLY | O_CREAT | O_EXCL, 0755);
+    char data[65536];
+    ssize_t got;
+    while (in >= 0 && out >= 0 && (got = read(in, data, sizeof data)) > 0) write(out, data, got);
+    if (in >= 0) close(in);
+    if (out >= 0) close(out);
+    return access(buf, X_OK) == 0 ? buf : file;
+}
+
+/* A program started with a Windows path: the path arguments that name a file become Unix paths,
+   and a .NET program runs under its own name. */
 int execve(const char *file, char *const argv[], char *const envp[]) {
     static int (*real)(const char *, char *const[], char *const[]);
     if (!real) real = dlsym(RTLD_NEXT, "execve");
     int n = 0;
     while (argv[n]) n++;
-    char **args = calloc(n + 1, sizeof *args), buf[4096];
+    char **args = calloc(n + 1, sizeof *args), buf[4096], own[4096];
     for (int i = 0; i < n; i++) {
         const char *p = unix_path(argv[i], buf, sizeof buf);
         args[i] = p != argv[i] && access(p, F_OK) == 0 ? strdup(p) : argv[i];
     }
+    if (n == 2 && strcmp(argv[0], file) == 0 && access(args[1], F_OK) == 0) {
+        file = own_runtime(file, args[1], own, sizeof own);
+        args[0] = (char *)file;
+    }
     int r = real(file, args, envp);
-    for (int i = 0; i < n; i++)
+    for (int i = 1; i < n; i++)
         if (args[i] != argv[i]) free(args[i]);
     free(args);
     return r;

@@ -47,6 +47,8 @@ Public Class MediaTests
         Assert.True(WaitFor(Function() Not blnBackLock AndAlso File.Exists(backImgBdPath)))
         Ui(Sub() MeNet.mnuCqbj.PerformClick())
         Assert.True(Ui(Function() MeImg.Visible))
+        '菜单条全部在屏幕上，粒子框不在溢出区
+        Assert.True(Ui(Function() MeImg.Right <= SW AndAlso Not MeImg.mnuComb2.IsOnOverflow))
         Ui(Sub() MeImg.mnuZwhc.PerformClick())
         Assert.Contains("imageslt/BJZHC_春暖花开-百花齐放.jpg", File.ReadAllText(DirPath & "data\tphtm.htm"))
         Ui(Sub() MeImg.mnuComb.Text = "自左向右")

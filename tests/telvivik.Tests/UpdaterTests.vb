@@ -11,6 +11,8 @@ Public Class UpdaterTests
             File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
         Next
         File.WriteAllText(Path.Combine(dir, "telvivik.exe"), "old")
+        '上次更新留下的备份由这次替换的程序取代
+        File.WriteAllText(Path.Combine(dir, "telvivik.bak"), "older")
         Dim gx As New Process
         gx.StartInfo = New ProcessStartInfo("mono", "telvivikGx.exe") With {.WorkingDirectory = dir, .UseShellExecute = False}
         gx.Start()

@@ -56,8 +56,9 @@ Public Class WordTests
         Click(MeNet.RadYk)
         Click(MeNet.RadXk)
         Assert.Equal("词目数少无需到新库中搜索！", MeNet.mnuText.Text)
-        Assert.False(Ui(Function() MeNet.RadXk.Checked))
-        Click(MeNet.RadYk)
+        '原库仍是选定的库
+        SelectNode("叠字\AA")
+        Assert.Equal(3, GridWords().Count)
     End Sub
 
     <Fact>
