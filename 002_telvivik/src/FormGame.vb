@@ -111,6 +111,7 @@ Public Class FormGame
     Friend Sub FormGame_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim blnOk As Boolean
         SeekImgRun = False
+        blnCjpd = False
         blnDmtms = False
         pictureTextImg = Nothing
         MeNet.mnuFile.Enabled = True
@@ -168,7 +169,7 @@ Public Class FormGame
     Private Sub WritJgf()
         LabelJb.Text = yxjb
         LabelJf.Text = yxjf
-        ButtonNext.Enabled = True
+        ButtonNext.Enabled = Not ButtonNew.Enabled
     End Sub
 
     Private Sub ButtonStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStart.Click
@@ -465,9 +466,10 @@ Public Class FormGame
     End Sub
 
     Private Sub CheckBox2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
-        ' Nothing has been revealed until shrMjNo is above 0. 词句竞猜 also counts its blinks in
-        ' shrMjNo (up to 20), and a new game form checks CheckBox2 while it is built.
-        If shrMjNo <= 0 OrElse shrMjNo > 10 Then Exit Sub
+        ' Nothing has been revealed until shrMjNo is above 0. Only a pair of 词句配对 is redrawn:
+        ' 词句竞猜 also counts its blinks in shrMjNo (up to 20), and a new game form checks
+        ' CheckBox2 while it is built, before its Text is set.
+        If shrMjNo <= 0 OrElse Me.Text <> "词句配对" Then Exit Sub
         Dim onFontSize As SizeF = GetWordSize(arrMj(shrMjNo - 1, 0), New Font("隶书", 50))
         Dim x As Short = (Panel1.Width - onFontSize.Width) / 2
         If CheckBox2.Checked Then
@@ -717,7 +719,8 @@ Public Class FormGame
         tipPlayer.Stream = My.Resources.扑的一声
         tipPlayer.LoadAsync()
         tipPlayer.Play()
-        MeGame.ButtonNext.Enabled = True
+        ' On the last pair only 下组 leads on.
+        MeGame.ButtonNext.Enabled = Not ButtonNew.Enabled
     End Sub
 
     Private Sub ButtonNew_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonNew.EnabledChanged
@@ -1056,7 +1059,7 @@ Public Class FormGame
         col2 = New SolidBrush(Color.FromArgb(100, 0, 0, 0))
         Do While True
             Dim foreMjWayStr As String
-            If blnDmtms = False AndAlso CxFs <> "娱乐词句竞猜" Then Exit Sub
+            If (blnDmtms = False AndAlso CxFs <> "娱乐词句竞猜") OrElse IsDisposed Then Exit Sub
             ' Drawing is skipped until the panel width is known.
             If w < 10 Then
                 GoTo ShowSS '主要是窗体大小未获取到，此时会出错

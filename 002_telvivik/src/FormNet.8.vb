@@ -3,11 +3,12 @@ Imports System.Threading
 Partial Public Class FormNet
     Inherits System.Windows.Forms.Form
 
-    Private Shared thShowDdt As Thread
+    Private Shared thShowDdt As Thread, ddtGame As FormGame
 
-    '游戏窗体的绘图循环 ShowDdt 在自己的线程上运行，已在运行时不再启动
+    '游戏窗体的绘图循环 ShowDdt 在自己的线程上运行，已为当前游戏窗体运行时不再启动
     Friend Shared Sub StartShowDdt()
-        If thShowDdt IsNot Nothing AndAlso thShowDdt.IsAlive Then Exit Sub
+        If thShowDdt IsNot Nothing AndAlso thShowDdt.IsAlive AndAlso ddtGame Is MeGame Then Exit Sub
+        ddtGame = MeGame
         thShowDdt = New Thread(AddressOf MeGame.ShowDdt)
         thShowDdt.IsBackground = True
         thShowDdt.Start()

@@ -115,11 +115,12 @@ Module ModXzch
     If yXl <= 0 Then yXl = MeNet.ComBox.Items(1) : MeNet.ComBox.Text = yXl
     arrFind = New ArrayList : sb = New System.Text.StringBuilder
     ' Repeats GetJlcl until the trunk holds at least yXl entries, because a chain can end early.
-    ' The loop ends only on that length or on a failure.
+    ' The loop ends on that length, on a failure, or after 100 tries with the last trunk built.
+    Dim nTry As Short
     Do
       bolOK = GetJlcl(yXl, strK, arrFind)
       If bolOK = False Then bolEnd = True : GoTo labEnd
-      If arrFind.Count >= yXl Then Exit Do
+      nTry += 1 : If arrFind.Count >= yXl OrElse nTry = 100 Then Exit Do
       arrFind.Clear()
     Loop While (True)
 

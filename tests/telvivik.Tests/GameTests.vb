@@ -57,6 +57,11 @@ Public Class GameTests
         Dim abc As String = MeGame.TextBox11.Text
         Assert.StartsWith("001一", abc)
         Assert.Equal(0, abc.Length Mod 4)
+        '每条链都短于接龙深度的字也在几秒内结束
+        For Each c As String In {"马", "龙"}
+            Assert.True(Task.Run(Sub() Search(c)).Wait(30000))
+            Assert.StartsWith("001" & c, MeGame.TextBox11.Text)
+        Next
     End Sub
 
     <Fact>
@@ -85,6 +90,31 @@ Public Class GameTests
         Ui(Sub() MeGame.ButtonNew.PerformClick())
         Assert.Equal(CStr(score), ReadXml(DirPath & "data\config.xml", "游戏积分", "title"))
         Assert.Equal(Mid(MeGame.LabelJb.Text, 4), ReadXml(DirPath & "data\config.xml", "游戏级别", "title"))
+    End Sub
+
+    <Fact>
+    Public Sub PairingLastPairAndClosingMidRound()
+        SelectNode("娱乐\词句配对")
+        Ui(Sub() MeGame.CheckBox1.Checked = False)
+        Ui(Sub() MeGame.ButtonStart.PerformClick())
+        For i As Integer = 1 To 9
+            Ui(Sub() MeGame.ButtonNon.PerformClick())
+            Ui(Sub() MeGame.ButtonNext.PerformClick())
+        Next
+        '最后一句指点之后只有下组
+        Ui(Sub() MeGame.ButtonNon.PerformClick())
+        Assert.False(Ui(Function() MeGame.ButtonNext.Enabled))
+        Ui(Sub() MeGame.ButtonNew.PerformClick())
+        Ui(Sub() MeGame.ButtonStart.PerformClick())
+        Assert.Equal(0, FormGame.shrMjNo)
+        Assert.True(FormGame.blnCjpd)
+        '回合中关闭窗口即结束回合，游戏可再开始
+        Ui(Sub() MeGame.Close())
+        Assert.False(FormGame.blnCjpd)
+        SelectNode("娱乐\词句配对")
+        Ui(Sub() MeGame.ButtonStart.PerformClick())
+        Assert.True(FormGame.blnCjpd)
+        Ui(Sub() MeGame.ButtonStart.PerformClick())
     End Sub
 
     <Theory>
@@ -124,10 +154,18 @@ Public Class GameTests
     <Fact>
     Public Sub NewGameWindowAfterGuessing()
         SelectNode("娱乐\词句竞猜")
-        FormGame.shrMjNo = 15
+        FormGame.shrMjNo = 10
         Ui(Sub() MeGame.Close())
-        SelectNode("娱乐\词句配对")
-        Assert.True(Ui(Function() MeGame.Visible))
+        SelectNode("娱乐\词语魔方")
+        '魔方画在新窗体上：第一格不是黑的
+        Assert.True(WaitFor(Function()
+                                Dim p As Point = MeGame.Panel1.PointToScreen(New Point(135, 165))
+                                Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                                    g.CopyFromScreen(p, Point.Empty, New Size(1, 1))
+                                    Return bmp.GetPixel(0, 0).ToArgb() <> Color.Black.ToArgb()
+                                End Using
+                            End Function))
+        Ui(Sub() MeGame.Close())
     End Sub
 
     <Fact>

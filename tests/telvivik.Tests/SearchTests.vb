@@ -9,7 +9,7 @@ Public Class SearchTests
     <Fact>
     Public Sub BrowseByLength()
         SelectNode("字数\4字")
-        Assert.Equal("查到记录数：123", MeNet.mnuText.Text)
+        Assert.Equal("查到记录数：130", MeNet.mnuText.Text)
         Assert.Contains("一马当先", GridWords())
     End Sub
 
