@@ -105,6 +105,8 @@ Partial Public Class FormNet
     Friend Sub wzb_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         SeekImgRun = False
         FormGame.blnCjpd = False
+        '窗体在结束前释放：结束时由终结器释放的菜单输入框会重排已释放的字体而出错
+        MeImg.Dispose() : Dispose()
         End
     End Sub
 
