@@ -21,4 +21,4 @@ MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" mono 002_telvivik/data/MakeData
 stubs/web.sh
 stubs/desktop.sh
 http_proxy=http://127.0.0.1:8118 MONO_IOMAP=all LD_PRELOAD="$top/run/libwin32.so" LD_LIBRARY_PATH="$top/run" \
-    FONTCONFIG_FILE="$top/stubs/fonts.conf" dotnet test -nologo --no-build tests/telvivik.Tests
+    FONTCONFIG_FILE="$top/stubs/fonts.conf" ALSA_CONFIG_PATH="$top/stubs/asound.conf" dotnet test -nologo --no-build tests/telvivik.Tests

@@ -150,7 +150,7 @@ Partial Public Class FormGame
                     End If
                     LabelJb.Text = yxjb
                     LabelJf.Text = yxjf
-                    player.LoadAsync()
+                    player.Load()
                     player.Play()
                     Exit For
                 Next

@@ -604,7 +604,7 @@ Public Class FormGame
                 jdjs = 0
                 Dim endSoundPlayer As New SoundPlayer
                 endSoundPlayer.Stream = My.Resources.扑的一声
-                endSoundPlayer.LoadAsync()
+                endSoundPlayer.Load()
                 endSoundPlayer.Play()
                 Exit Sub
             End If
@@ -613,7 +613,7 @@ Public Class FormGame
             If jdjs Mod 4 = 1 Then
                 Dim mSoundPlayer As New SoundPlayer
                 mSoundPlayer.Stream = My.Resources.tick
-                mSoundPlayer.LoadAsync()
+                mSoundPlayer.Load()
                 mSoundPlayer.Play()
             End If
             Thread.Sleep(ycshsj)        '不然的话定时器反应不依
@@ -717,7 +717,7 @@ Public Class FormGame
         End Select
         tipPlayer = New SoundPlayer
         tipPlayer.Stream = My.Resources.扑的一声
-        tipPlayer.LoadAsync()
+        tipPlayer.Load()
         tipPlayer.Play()
         ' On the last pair only 下组 leads on.
         MeGame.ButtonNext.Enabled = Not ButtonNew.Enabled
@@ -1468,7 +1468,7 @@ ShowSS:
         ' A missing sound file is skipped silently.
         If File.Exists(strLJ) Then
             mySoundPlayer.SoundLocation = strLJ
-            mySoundPlayer.LoadAsync()
+            mySoundPlayer.Load()
             mySoundPlayer.Play()
         End If
     End Sub

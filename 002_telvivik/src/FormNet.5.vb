@@ -156,7 +156,7 @@ br_Explode:
                     blnZjLock = False
                     mnuText.Text = ""
                     player.Stream = My.Resources.扑的一声
-                    player.LoadAsync()
+                    player.Load()
                     player.Play()
                     Exit Sub
                 End If
@@ -170,7 +170,7 @@ br_Equal:
             blnTextLock = False
 
             player.Stream = My.Resources.咚咚咚
-            player.LoadAsync()
+            player.Load()
             player.Play()
 
             ' This lock is true after a hit and false after a miss; LabelZj_Click reads it.
