@@ -153,18 +153,21 @@ Public Class GameTests
 
     <Fact>
     Public Sub NewGameWindowAfterGuessing()
+        Ui(Sub() MeNet.ListBox4.SelectedItem = "缺省背景")
         SelectNode("娱乐\词句竞猜")
         FormGame.shrMjNo = 10
         Ui(Sub() MeGame.Close())
-        SelectNode("娱乐\词语魔方")
-        '魔方画在新窗体上：第一格不是黑的
-        Assert.True(WaitFor(Function()
-                                Dim p As Point = MeGame.Panel1.PointToScreen(New Point(135, 165))
-                                Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
-                                    g.CopyFromScreen(p, Point.Empty, New Size(1, 1))
-                                    Return bmp.GetPixel(0, 0).ToArgb() <> Color.Black.ToArgb()
-                                End Using
-                            End Function))
+        '新的游戏窗体有自己的绘图循环：画板左上部不是黑的
+        For Each game As String In {"词句竞猜", "词语魔方"}
+            SelectNode("娱乐\" & game)
+            Assert.True(WaitFor(Function()
+                                    Dim p As Point = MeGame.Panel1.PointToScreen(New Point(100, 130))
+                                    Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                                        g.CopyFromScreen(p, Point.Empty, New Size(1, 1))
+                                        Return bmp.GetPixel(0, 0).ToArgb() <> Color.Black.ToArgb()
+                                    End Using
+                                End Function))
+        Next
         Ui(Sub() MeGame.Close())
     End Sub
 
