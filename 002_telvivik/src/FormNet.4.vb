@@ -121,6 +121,7 @@ Loop2:  SeekImgRun = False : musicFile = Nothing
         If CxFs = "英语" Then
             word.py = arrWmWzJj(jj, 1) : word.cy = arrWmWzJj(jj, 2) : intpy = 2
             If Not blnReg Then word.cy = "词意因故未能显示！"
+            MeNet.LabSeek.Enabled = True
             GoTo Loop5
         End If
         ' From here on word.ID is the new entry, taken from column 0 of arrWmWzJj.

@@ -80,6 +80,7 @@ Public Class SearchTests
         Search("act")
         ClickWord("action")
         Assert.StartsWith("act_ion" & vbCrLf & "action", Ui(Function() MeNet.RichTextBox1.Text))
+        Assert.True(Ui(Function() MeNet.LabSeek.Enabled))
     End Sub
 
     <Fact>
