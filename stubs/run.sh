@@ -3,9 +3,9 @@
 # the web servers (web.sh, reached through http_proxy), the Windows host library (stubs/win32,
 # preloaded and mapped by telvivik.exe.config), the Windows fonts (fonts.conf), the Windows
 # desktop (desktop.sh), the sound card (asound.conf) and a Chinese Windows code page and culture
-# (locale zh_CN.GB2312). Mono runs
-# under the program's own name (a copy of the runtime in run/), so the process list shows
-# "telvivik" as Windows would, and telvivik's check for a second copy finds it.
+# (locale zh_CN.GB2312). Mono runs under the program's own name (a copy of the runtime in run/),
+# so the process list shows "telvivik" as Windows would, and telvivik's check for a second copy
+# finds it.
 # Needs a display: DISPLAY=:99 stubs/run.sh telvivik.exe
 top=$(cd "$(dirname "$0")/.." && pwd)
 "$top/stubs/web.sh"

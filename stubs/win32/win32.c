@@ -141,10 +141,11 @@ int execve(const char *file, char *const argv[], char *const envp[]) {
     }
     if (n == 2 && strcmp(argv[0], file) == 0 && access(args[1], F_OK) == 0) {
         file = own_runtime(file, args[1], own, sizeof own);
-        args[0] = (char *)file;
+        if (args[0] != argv[0]) free(args[0]);
+        args[0] = strdup(file);
     }
     int r = real(file, args, envp);
-    for (int i = 1; i < n; i++)
+    for (int i = 0; i < n; i++)
         if (args[i] != argv[i]) free(args[i]);
     free(args);
     return r;
