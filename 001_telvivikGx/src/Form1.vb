@@ -47,6 +47,7 @@ Public Class Form1
             Catch ex2 As Exception
                 MsgBox("处理出错，本次升级失败！", MsgBoxStyle.Information, "友情提示")
             End Try
+            Exit Sub
         End Try
 
         Timer1.Enabled = True
@@ -54,10 +55,11 @@ Public Class Form1
 
     Private Function DownLoadData(ByVal URL As String, ByVal saveFile As String) As Boolean
         '此处的URL是一个指向你要下载的文件的地址的字符串。saveFile是你要保存到硬盘上的相对或绝对路径，最后make sure目录已经存在
+        Dim Myrp As System.Net.HttpWebResponse = Nothing, so As System.IO.Stream = Nothing
         Try
             Dim Myrq As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(URL)
             Myrq.Timeout = 8000
-            Dim Myrp As System.Net.HttpWebResponse = Myrq.GetResponse
+            Myrp = Myrq.GetResponse
             Dim totalBytes As Long = Myrp.ContentLength
             If totalBytes = -1 Then
                 MsgBox("文件【" & saveFile & "】下载失败，请另选时段更新！", MsgBoxStyle.Information, "友情提示")
@@ -65,7 +67,7 @@ Public Class Form1
             End If
             ProgressBar1.Maximum = totalBytes
             Dim st As System.IO.Stream = Myrp.GetResponseStream()
-            Dim so As System.IO.Stream = New System.IO.FileStream(saveFile, IO.FileMode.Create)
+            so = New System.IO.FileStream(saveFile, IO.FileMode.Create)
             Dim totalDownloadedByte As Long = 0
             Dim by As Byte() = New Byte(1024) {}
             Dim osize As Integer
@@ -83,6 +85,9 @@ Public Class Form1
         Catch ex As Exception
             MsgBox("文件【" & saveFile & "】下载失败，请另选时段更新！", MsgBoxStyle.Information, "友情提示")
             Return False
+        Finally
+            If so IsNot Nothing Then so.Close()
+            If Myrp IsNot Nothing Then Myrp.Close()
         End Try
     End Function
 

@@ -64,6 +64,7 @@ Public Class FormGame
 
     Dim centerPoint As Point
     Dim jdjs As Single
+    Dim cjpdRound As Integer
     Const SKSJ As Short = 10000
     Const HBW As Short = 2000, HBH As Short = 2000
     Private blnDrawCyWc As Boolean, blnJlcj As Boolean
@@ -153,9 +154,9 @@ Public Class FormGame
     ''' </summary>
     Private Sub Panel1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel1.SizeChanged
         If FormNet.blnStart Then
-            sizeChange = True
             w = Panel1.Width
             h = Panel1.Height
+            sizeChange = True
         End If
     End Sub
 
@@ -217,7 +218,7 @@ Public Class FormGame
                     blnCjpd = True
                     Dim thShowTs As New Thread(AddressOf ShowCjpd)
                     thShowTs.Start()
-                    ButtonNext.Enabled = True
+                    If Not CheckBox1.Checked Then ButtonNext.Enabled = True
             End Select
             ButtonNon.Enabled = True
             ButtonNew.Enabled = False
@@ -543,6 +544,8 @@ Public Class FormGame
         ' that flag is raised again.
         If blnDrawCyWc Then
             blnDrawCyWc = False
+            If Not srcHDC.Equals(IntPtr.Zero) Then DeleteDC(srcHDC)
+            If Not HBitmapSrc.Equals(IntPtr.Zero) Then DeleteObject(HBitmapSrc)
             srcHDC = CreateCompatibleDC(IntPtr.Zero)
             HBitmapSrc = srcBitmap.GetHbitmap()     ' The source bitmap object   现代不支持
             SelectObject(srcHDC, HBitmapSrc)    '画到内存中的视图
@@ -576,7 +579,10 @@ Public Class FormGame
         Dim r As Single = 2 * Math.PI * Radius
         Dim n As Short = r / 10   '以点之间的距离10象素出发
         Dim timeAverage As Single = 360 / n
-        Do While blnCjpd
+        ' Each countdown is a new round. A countdown thread still asleep from an earlier pair sees
+        ' the round change and ends, so only one countdown runs.
+        cjpdRound += 1 : Dim myRound As Integer = cjpdRound
+        Do While blnCjpd AndAlso myRound = cjpdRound
             ' The negative angle moves the marks anticlockwise on screen, because screen y grows
             ' downward.
             degree = -timeAverage * jdjs * Math.PI / 180 '求得弧度
@@ -789,21 +795,22 @@ Public Class FormGame
     Private Function DownFile(ByVal URL As String, ByVal saveFile As String) As Boolean
         Dim strImgFile, preImgFile As String, x As IntPtr
         Dim totalBytesToRecive As Long
+        Dim myrp As HttpWebResponse = Nothing, myfile As System.IO.FileStream = Nothing
         '-----------
         Try
-            strImgFile = Dir() & "image\gb0.ani"
+            strImgFile = DirPath & "image\gb0.ani"
             x = LoadCursorFromFile(strImgFile)
             Me.Cursor = New Cursor(x)
-            strImgFile = Dir() & "image\gb0.ani"
+            strImgFile = DirPath & "image\gb0.ani"
             preImgFile = strImgFile
             Dim myrq As HttpWebRequest = WebRequest.Create(URL)
             ' The connection gets five seconds before GetResponse throws. Any failure is reported
             ' once and returns False.
             myrq.Timeout = 5000
-            Dim myrp As HttpWebResponse = myrq.GetResponse
+            myrp = myrq.GetResponse
             totalBytesToRecive = myrp.ContentLength
             Dim mystr As System.IO.Stream = myrp.GetResponseStream
-            Dim myfile = New System.IO.FileStream(saveFile, IO.FileMode.Create)
+            myfile = New System.IO.FileStream(saveFile, IO.FileMode.Create)
             Dim totalBytesReceived As Long = 0
             ' An array declared (1024) has 1025 elements, so each Read asks for up to 1025 bytes.
             Dim byteBuffer(1024) As Byte  '一次接收1k
@@ -816,25 +823,25 @@ Public Class FormGame
                 ' first cursor stays.
                 Select Case dltZb
                     Case 0.5 To 10
-                        strImgFile = Dir() & "image\gb1.ani"
+                        strImgFile = DirPath & "image\gb1.ani"
                     Case 10.1 To 20
-                        strImgFile = Dir() & "image\gb2.ani"
+                        strImgFile = DirPath & "image\gb2.ani"
                     Case 20.1 To 30
-                        strImgFile = Dir() & "image\gb3.ani"
+                        strImgFile = DirPath & "image\gb3.ani"
                     Case 30.1 To 40
-                        strImgFile = Dir() & "image\gb4.ani"
+                        strImgFile = DirPath & "image\gb4.ani"
                     Case 40.1 To 50
-                        strImgFile = Dir() & "image\gb5.ani"
+                        strImgFile = DirPath & "image\gb5.ani"
                     Case 50.1 To 60
-                        strImgFile = Dir() & "image\gb6.ani"
+                        strImgFile = DirPath & "image\gb6.ani"
                     Case 60.1 To 70
-                        strImgFile = Dir() & "image\gb7.ani"
+                        strImgFile = DirPath & "image\gb7.ani"
                     Case 70.1 To 80
-                        strImgFile = Dir() & "image\gb8.ani"
+                        strImgFile = DirPath & "image\gb8.ani"
                     Case 80.1 To 90
-                        strImgFile = Dir() & "image\gb9.ani"
+                        strImgFile = DirPath & "image\gb9.ani"
                     Case 90.1 To 100
-                        strImgFile = Dir() & "image\gb10.ani"
+                        strImgFile = DirPath & "image\gb10.ani"
                 End Select
                 ' A cursor file is loaded only when the band changes, not on every chunk.
                 If strImgFile <> preImgFile Then
@@ -854,6 +861,8 @@ Public Class FormGame
             Me.Cursor = Cursors.Arrow
             Return True
         Catch ex As Exception
+            If myfile IsNot Nothing Then myfile.Close()
+            If myrp IsNot Nothing Then myrp.Close()
             Me.Cursor = Cursors.Arrow
             MsgBox("网络资源下载失败", vbOKOnly + vbInformation, "友情提示")
             Return False
@@ -908,6 +917,9 @@ Public Class FormGame
         ' A missing Wallpaper value or a missing file falls back to sjbackImg at screen size.
         If swzmLj = "nothing" Or Not File.Exists(swzmLj) Then
             imgArea.grpDraw.DrawImage(sjbackImg, 0, 0, SW, SH)
+            ' With no wallpaper set, the picture drawn is kept in pic\ as the plain picture of the
+            ' composite.
+            If swzmLj = "nothing" OrElse swzmLj = "" Then swzmLj = DirPath & "pic\sjback.bmp" : sjbackImg.Save(swzmLj, ImageFormat.Bmp)
         Else
             Dim tmLlj As String, tmpLj As Short = 1
             ' An "_new" path is a composite from an earlier run. Stripping "_new" recovers the
@@ -919,14 +931,14 @@ Public Class FormGame
                     tmLlj = Replace(tmLlj, ".bmp", ".jpg")
                 End If
                 Try
-                    imgArea.grpDraw.DrawImage(New Bitmap(tmLlj), 0, 0, SW, SH)
+                    Dim tmImg As New Bitmap(tmLlj) : imgArea.grpDraw.DrawImage(tmImg, 0, 0, SW, SH) : tmImg.Dispose()
                     swzmLj = tmLlj
                 Catch ex As Exception
                     MsgBox("出现错误！", vbOKOnly + vbInformation, "提示")
                     Exit Sub
                 End Try
             Else
-                imgArea.grpDraw.DrawImage(New Bitmap(swzmLj), 0, 0, SW, SH)
+                Dim swImg As New Bitmap(swzmLj) : imgArea.grpDraw.DrawImage(swImg, 0, 0, SW, SH) : swImg.Dispose()
             End If
         End If
         If pictureTextImg IsNot Nothing Then
@@ -941,6 +953,7 @@ Public Class FormGame
             Try
                 imgArea.bitSave.Save(strsave, System.Drawing.Imaging.ImageFormat.Bmp)
             Catch ex As Exception
+                imgArea.bitSave.Dispose() : imgArea.grpDraw.Dispose() : Exit Sub
             End Try
             imgArea.bitSave.Dispose()
             imgArea.grpDraw.Dispose()
@@ -971,9 +984,11 @@ Public Class FormGame
             BackImgs = New Bitmap(My.Resources.csfg)
         End Try
         Try
-            ' Writes the chosen picture as BMP over whatever file the registry names as the
-            ' wallpaper. Save and apply failures are swallowed, so a missing backImg leaves the
-            ' desktop unchanged.
+            ' Writes the chosen picture as BMP beside the wallpaper the registry names, as
+            ' <name minus 4-character extension>_new.bmp, so the wallpaper file itself is kept.
+            ' Save and apply failures are swallowed, so a missing backImg leaves the desktop
+            ' unchanged.
+            If InStr(swzmLj, "_new") = 0 Then swzmLj = Mid(swzmLj, 1, Len(swzmLj) - 4) & "_new.bmp"
             BackImgs.Save(swzmLj, ImageFormat.Bmp)
             BackImgs = Nothing
             SystemParametersInfo(20, 0, swzmLj, 3)

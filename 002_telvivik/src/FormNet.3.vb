@@ -136,7 +136,9 @@ Partial Public Class FormNet
         ' Index is -1 when there is no item to draw. The background is still painted first.
         If e.Index = -1 Then Exit Sub
 
-        e.Graphics.DrawString(tmpArr(e.Index), New Font("宋体", 9), New SolidBrush(ArrColor(e.Index)), rect)
+        Dim itemFont As New Font("宋体", 9), itemBrush As New SolidBrush(ArrColor(e.Index))
+        e.Graphics.DrawString(tmpArr(e.Index), itemFont, itemBrush, rect)
+        itemFont.Dispose() : itemBrush.Dispose()
 
     End Sub
 
@@ -172,8 +174,10 @@ Partial Public Class FormNet
                     oldW = MeGame.Panel1.Width
                     oldH = MeGame.Panel1.Height
                     backImg = New Bitmap(tmpWhitefile)
-                    ' Stretched to Panel1's size, for example 20×20 up to 800×600.
-                    backImg = New Bitmap(backImg, New Size(oldW, oldH))
+                    ' Stretched to Panel1's size, for example 20×20 up to 800×600. The file's bitmap
+                    ' is then released.
+                    Dim whiteImg As Bitmap = backImg
+                    backImg = New Bitmap(whiteImg, New Size(oldW, oldH)) : whiteImg.Dispose()
                     blnBackLock = False
                     tmpHome = Nothing
                 Case "网络解释"
@@ -271,7 +275,7 @@ Partial Public Class FormNet
             If e.X > 0 And e.X < SttLen Then
                 DataGridView1.Rows(RowIndex).Cells(ColumnIndex).Style.ForeColor = Color.Blue
                 DataGridView1.Rows(RowIndex).Cells(ColumnIndex).Style.Font = New Font("宋体", 9, FontStyle.Bold)
-                Dim UserCuorsor As IntPtr = LoadCursorFromFile(DirPath & "gbHand.cur")
+                Static UserCuorsor As IntPtr = LoadCursorFromFile(DirPath & "gbHand.cur")
                 DataGridView1.Cursor = New Cursor(UserCuorsor)
             Else
                 DataGridView1.Cursor = Cursors.Arrow

@@ -168,10 +168,10 @@ Loop2:  SeekImgRun = False : musicFile = Nothing
                     word.cy = MdbRow(1)
                     word.cy = Replace(word.cy, "。。", "。")
                 Else
-                    word.cy = "空"
+                    word.cy = "空" : word.py = Nothing
                 End If
             Else
-                word.cy = "空"
+                word.cy = "空" : word.py = Nothing
             End If
             ' Line feeds are stripped only when the text contains a tab.
             Dim Int As Integer = InStr(word.cy, vbTab)

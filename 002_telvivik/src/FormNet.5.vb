@@ -18,7 +18,7 @@ Partial Public Class FormNet
 
         ' A root node is rejected before any other check, so the parent lookup below always has a
         ' child node to work from.
-        If Sub_Main.MeNet.TreeView1.SelectedNode.Level = 0 Then
+        If Sub_Main.MeNet.TreeView1.SelectedNode IsNot Nothing AndAlso Sub_Main.MeNet.TreeView1.SelectedNode.Level = 0 Then
             Beep()
             mnuText.Text = "先要选择树状视图中的子结点！"
             Return
@@ -245,6 +245,7 @@ br_Equal:
 
         If File.Exists(strKey) = False Then
             MeNet.mnuText.Text = "词库文件损坏！"
+            Me.Cursor = Cursors.Arrow : MeNet.ProgressBar1.Visible = False
             Exit Sub
         End If
 
@@ -259,6 +260,7 @@ br_Equal:
             If File.Exists(tempFile) Then
                 File.Delete(tempFile)
             End If
+            Me.Cursor = Cursors.Arrow : MeNet.ProgressBar1.Visible = False
             Exit Sub
         End If
 
@@ -280,10 +282,11 @@ br_Equal:
                 End If
 
                 If File.Exists(strMdbFile) Then
-                    File.Delete(tempFile)
+                    File.Delete(strMdbFile)
                 End If
             Catch exp1 As Exception
             End Try
+            Me.Cursor = Cursors.Arrow : MeNet.ProgressBar1.Visible = False
             Exit Sub
         End Try
 

@@ -170,16 +170,16 @@ Partial Public Class FormNet
         ' made.
         Dim jpqFile As String = DirPath & "tempImg\" & FormGame.shrMjNo.ToString & ".jpg"
         If Not IO.File.Exists(jpqFile) Then
+            Dim SavamStream As IO.Stream = Nothing, LocfsStream As IO.Stream = Nothing
             Try
                 BackImgUrl = collDownUrl.Item(FormGame.shrMjNo)
                 ' VB array bounds are inclusive, so this buffer holds 1025 bytes.
-                Dim bytes(1024) As Byte, SavamStream As IO.Stream, LocfsStream As IO.Stream
+                Dim bytes(1024) As Byte
                 Dim myRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(BackImgUrl)
                 Dim myResponse As System.Net.HttpWebResponse = myRequest.GetResponse
                 Dim file_Length As Long = myResponse.ContentLength
-                ' When the server sends no length, ContentLength is -1 and Maximum rejects it. The
-                ' Catch then skips the download before any file is created.
-                MeNet.ProgressBar1.Maximum = file_Length
+                ' When the server sends no length, ContentLength is -1 and the bar keeps its Maximum.
+                If file_Length > 0 Then MeNet.ProgressBar1.Maximum = file_Length
                 LocfsStream = myResponse.GetResponseStream         '获取数据流
                 SavamStream = New IO.FileStream(jpqFile, IO.FileMode.Create) '创建新文件
                 Dim iByteSize As Integer, ilLen As Long
@@ -188,11 +188,14 @@ Partial Public Class FormNet
                     SavamStream.Write(bytes, 0, iByteSize)                       '写入新文件
                     iByteSize = LocfsStream.Read(bytes, 0, bytes.Length)        '读取数据
                     ilLen = iByteSize + ilLen
-                    MeNet.ProgressBar1.Value = ilLen
+                    If ilLen <= MeNet.ProgressBar1.Maximum Then MeNet.ProgressBar1.Value = ilLen
                 Loop
                 SavamStream.Close()
                 LocfsStream.Close()
             Catch ex As Exception                                   '指向地址没有文件，或文件已被删除或改名
+                ' A partial file is removed, so it is not taken for a cached picture later.
+                If LocfsStream IsNot Nothing Then LocfsStream.Close()
+                If SavamStream IsNot Nothing Then SavamStream.Close() : IO.File.Delete(jpqFile)
             End Try
         End If
         ' This is checked again because a failed download above is swallowed silently.
@@ -221,19 +224,20 @@ Partial Public Class FormNet
         SeekImgRun = False
         If collDownUrl.Count = 0 Then Exit Sub
         FormGame.shrMjNo = FormGame.shrMjNo - 1
-        ' The index wraps only after going below 0. With 3 URLs the sequence is 2→1→0→3.
-        If FormGame.shrMjNo < 0 Then FormGame.shrMjNo = collDownUrl.Count
+        ' collDownUrl is read with 1-based indexes. With 3 URLs the sequence is 2→1→3.
+        If FormGame.shrMjNo < 1 Then FormGame.shrMjNo = collDownUrl.Count
         MeNet.ProgressBar1.Visible = True
         MeNet.ProgressBar1.Value = 2
         Dim jpqFile As String = DirPath & "tempImg\" & FormGame.shrMjNo.ToString & ".jpg"
         If Not IO.File.Exists(jpqFile) Then
+            Dim SavamStream As IO.Stream = Nothing, LocfsStream As IO.Stream = Nothing
             Try
                 BackImgUrl = collDownUrl.Item(FormGame.shrMjNo)
-                Dim bytes(1024) As Byte, SavamStream As IO.Stream, LocfsStream As IO.Stream
+                Dim bytes(1024) As Byte
                 Dim myRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(BackImgUrl)
                 Dim myResponse As System.Net.HttpWebResponse = myRequest.GetResponse
                 Dim file_Length As Long = myResponse.ContentLength
-                MeNet.ProgressBar1.Maximum = file_Length
+                If file_Length > 0 Then MeNet.ProgressBar1.Maximum = file_Length
                 LocfsStream = myResponse.GetResponseStream         '获取数据流
                 SavamStream = New IO.FileStream(jpqFile, IO.FileMode.Create) '创建新文件
                 Dim iByteSize As Integer, ilLen As Long
@@ -242,11 +246,14 @@ Partial Public Class FormNet
                     SavamStream.Write(bytes, 0, iByteSize)                       '写入新文件
                     iByteSize = LocfsStream.Read(bytes, 0, bytes.Length)        '读取数据
                     ilLen = iByteSize + ilLen
-                    MeNet.ProgressBar1.Value = ilLen
+                    If ilLen <= MeNet.ProgressBar1.Maximum Then MeNet.ProgressBar1.Value = ilLen
                 Loop
                 SavamStream.Close()
                 LocfsStream.Close()
             Catch ex As Exception                                   '指向地址没有文件，或文件已被删除或改名
+                ' A partial file is removed, so it is not taken for a cached picture later.
+                If LocfsStream IsNot Nothing Then LocfsStream.Close()
+                If SavamStream IsNot Nothing Then SavamStream.Close() : IO.File.Delete(jpqFile)
             End Try
         End If
         If IO.File.Exists(jpqFile) Then

@@ -278,6 +278,9 @@ Partial Public Class FormNet
         ' value.
         If Wallpaper_old = "nothing" Or (Not File.Exists(Wallpaper_old)) Then
             imgArea.grpDraw.DrawImage(My.Resources.csfg, 0, 0, SW, SH)
+            ' With no wallpaper set, the picture drawn is kept in pic\ as the plain picture of the
+            ' composite.
+            If Wallpaper_old = "nothing" OrElse Wallpaper_old = "" Then Wallpaper_old = DirPath & "pic\csfg.bmp" : My.Resources.csfg.Save(Wallpaper_old, Imaging.ImageFormat.Bmp)
         Else
             ' A name containing "_new" is a wallpaper this method painted before. Drawing from the
             ' file without that suffix keeps the new text from stacking on top of the old text.
@@ -289,14 +292,14 @@ Partial Public Class FormNet
                     yc = Replace(yc, ".bmp", ".jpg")
                 End If
                 Try
-                    imgArea.grpDraw.DrawImage(New Bitmap(yc), 0, 0, SW, SH)
+                    Dim ycImg As New Bitmap(yc) : imgArea.grpDraw.DrawImage(ycImg, 0, 0, SW, SH) : ycImg.Dispose()
                     Wallpaper_old = yc
                 Catch ex As Exception
                     MsgBox("出现错误！", MsgBoxStyle.Information, "提示")
                     Exit Sub
                 End Try
             Else
-                imgArea.grpDraw.DrawImage(New Bitmap(Wallpaper_old), 0, 0, SW, SH)
+                Dim oldImg As New Bitmap(Wallpaper_old) : imgArea.grpDraw.DrawImage(oldImg, 0, 0, SW, SH) : oldImg.Dispose()
             End If
         End If
         Dim strFormat As StringFormat
@@ -324,7 +327,7 @@ Partial Public Class FormNet
             Try
                 .bitSave.Save(Wallpaper_new, Imaging.ImageFormat.Bmp)
             Catch ex As Exception
-
+                .bitSave.Dispose() : .grpDraw.Dispose() : Exit Sub
             End Try
 
             .bitSave.Dispose()
@@ -345,7 +348,7 @@ Partial Public Class FormNet
         ' order.
         myDialog.CustomColors = New Integer(15) {6916092, 15195440, 16107657, 1836924, 3758726, 12566463, 7526079, 7405793, 6945974, 241502, 2296476, 5130294, 3102017, 7324121, 14993507, 11730944}
         myDialog.ShowHelp = True
-        Call myDialog.ShowDialog()
+        If myDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' Stored as "R,G,B", for example "255,0,0". This is the string ColorStringToColor parses
         ' when the wallpaper text is drawn.
         MyColorStr = myDialog.Color.R & "," & myDialog.Color.G & "," & myDialog.Color.B

@@ -167,17 +167,18 @@ Partial Public Class ImgBrows
         MeNet.ProgressBar1.Visible = True
         Dim tfx As String = Strings.Right(imgUrl, 4)
         Dim webfilePath As String = DirPath & "tempImg\" & imgNo & tfx  '-----"图片序号-图片url的hash码.gif"
+        Dim stmRes As IO.Stream = Nothing, newfile As FileStream = Nothing
         Try
             Dim req As HttpWebRequest
             Dim res As HttpWebResponse
             req = WebRequest.Create(imgUrl)
             res = req.GetResponse
             Dim totalLen As Long = res.ContentLength
-            MeNet.ProgressBar1.Maximum = totalLen
+            If totalLen > 0 Then MeNet.ProgressBar1.Maximum = totalLen
 
-            Dim stmRes As IO.Stream = res.GetResponseStream
+            stmRes = res.GetResponseStream
 
-            Dim newfile As New FileStream(webfilePath, FileMode.Create)
+            newfile = New FileStream(webfilePath, FileMode.Create)
             Dim by(1024) As Byte
             Dim loadedByte As Long
             Dim k As Integer = stmRes.Read(by, 0, by.Length)
@@ -186,11 +187,13 @@ Partial Public Class ImgBrows
                 newfile.Write(by, 0, k)
                 k = stmRes.Read(by, 0, by.Length)
                 loadedByte = k + loadedByte
-                MeNet.ProgressBar1.Value = loadedByte
+                If loadedByte <= MeNet.ProgressBar1.Maximum Then MeNet.ProgressBar1.Value = loadedByte
             End While
             newfile.Close()
             stmRes.Close()
         Catch ex As Exception
+            If stmRes IsNot Nothing Then stmRes.Close()
+            If newfile IsNot Nothing Then newfile.Close() : File.Delete(webfilePath)
         End Try
 
         If IO.File.Exists(webfilePath) Then

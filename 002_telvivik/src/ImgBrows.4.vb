@@ -297,6 +297,7 @@ Partial Public Class ImgBrows
             word.userName = XcText
             mnuYhxx.Checked = False
         End If
+        fontX.Dispose()
         TextBox1.Visible = False
         ButtonWc.Visible = False
         ButtonQx.Visible = False

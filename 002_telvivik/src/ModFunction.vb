@@ -372,7 +372,8 @@ SplitEnd:
         bitSave2.Dispose()
         ms2 = New MemoryStream
         ms2.Write(b, 0, b.Length)
-        ReadImgForStream555 = New Bitmap(ms2)
+        ms2.Position = 0
+        ReadImgForStream555 = New Bitmap(New Bitmap(ms2))
         ms2.Dispose()
     End Function '将一个文件以Bitmap文本的形式保存。
     Public Function GetImgForArray(ByVal PicFile As String) As Bitmap
@@ -381,7 +382,7 @@ SplitEnd:
         If System.IO.File.Exists(PicFile) Then
             Try
                 fs = New System.IO.FileStream(PicFile, IO.FileMode.Open, IO.FileAccess.Read) '打开文件流
-                bit = Drawing.Bitmap.FromStream(fs) '加载图片
+                Dim ms As New IO.MemoryStream : fs.CopyTo(ms) : bit = Drawing.Bitmap.FromStream(ms) '加载图片
                 fs.Close() '关闭文件流
                 fs = Nothing
             Catch ex As Exception
@@ -440,7 +441,7 @@ SplitEnd:
             Pic.Dispose()
             File.Copy(CopyPicName, SourcePic, True)
         Catch ex As Exception
-
+            Return False
         End Try
         Return True
     End Function
@@ -457,6 +458,7 @@ SplitEnd:
             hre.KeepAlive = False
             Dim StmRead As New StreamReader(hre2.GetResponseStream, System.Text.Encoding.GetEncoding("GB2312"))
             Dim strHtml As String = StmRead.ReadToEnd()
+            StmRead.Close() : hre2.Close()
             Return strHtml
         Catch ex As Exception
             Return Nothing
@@ -493,6 +495,7 @@ SplitEnd:
         objRequest.Timeout = 5000
         Try
             objResponse = objRequest.GetResponse()
+            objResponse.Close()
             ResourceExists = True
         Catch ex As Exception
             ResourceExists = False
@@ -562,7 +565,7 @@ SplitEnd:
     '   返 回 值：成功返回 True ,否则返回 False  
     '******************************************************************************
     Public Function DataJoin(ByVal strSql As String, ByVal strSjkName As String, ByVal strTabName As String, ByVal strPass As String, ByVal intTableNo As Byte, ByVal strType As String) As Boolean
-        Dim DirPathPic As String = Dir() & "music_dhx\sx\rw\"
+        Dim DirPathPic As String = DirPath & "music_dhx\sx\rw\"
         Dim ds As DataSet
         Dim myDataAdapter As OleDb.OleDbDataAdapter
         Dim connStr As String
@@ -800,7 +803,7 @@ SplitEnd:
                 X = InStr(strColor, ".")
                 Dim zh As String = Mid(strColor, X + 1)
                 For X = 0 To UBound(kc)
-                    If InStr(kc(X).ToString, zh) > 0 Then
+                    If kc(X).ToString = zh Then
                         Exit For
                     End If
                 Next
@@ -936,7 +939,7 @@ SplitEnd:
         Dim shrLen1, shrLen2 As Int16
         If fileName = "Color" Then Return False
         shrLen1 = InStrRev(fileName, "\")
-        shrLen2 = InStr(fileName, ".")
+        shrLen2 = InStrRev(fileName, ".")
         mainFile = Mid(fileName, shrLen1 + 1, shrLen2 - shrLen1 - 1)
         If InStr(sysPatt, mainFile) > 0 Then
             Return True
@@ -1095,6 +1098,7 @@ SplitEnd:
         myStr(0) = 1 + sZdiu
         If sZdiu = 0 Then
             strZjLong = strZj
+            myStr(1) = Len(strZj).ToString : myStr(2) = strZjLong
         Else
             strZjLong = Nothing
             For shr1 = 1 To sZdiu + 1

@@ -10,7 +10,7 @@ Partial Module ModImg
             Dim backImgType As String = Nothing
             ' Without a background file nothing is written, and the menu shows the failure text.
             If IO.File.Exists(backImgBdPath) Then
-                backImg = Drawing.Bitmap.FromFile(backImgBdPath)
+                backImg = GetImgForArray(backImgBdPath)
                 backImgType = backImgBdPath.Substring(backImgBdPath.LastIndexOf(".") + 1).ToLower
             Else
                 MeNet.mnuText.Text = "保存失败!"
@@ -72,7 +72,7 @@ Partial Module ModImg
             ' The XML is built by concatenation, so a "<" or "&" in any text makes LoadXml throw
             ' and the save is reported as failed. A Nothing foreground gives an empty foreimg
             ' element.
-            myDoc.LoadXml("<pic><imginfor>" & backinfor & "</imginfor><cminfor>" & myCmInfor & "</cminfor><foreimg>" & foreImg & "</foreimg><photo>" & backImgBase64Str & "</photo></pic>")
+            myDoc.LoadXml("<pic><imginfor>" & Security.SecurityElement.Escape(backinfor) & "</imginfor><cminfor>" & Security.SecurityElement.Escape(myCmInfor) & "</cminfor><foreimg>" & foreImg & "</foreimg><photo>" & backImgBase64Str & "</photo></pic>")
             Dim xmlSaveFlie As String = DirPath & "image\" & word.ID & ".xml"
             myDoc.Save(xmlSaveFlie)
             ' Clears the background lock that SeekImage sets while replacing backImg.
@@ -392,9 +392,9 @@ Partial Module ModImg
                 Dim buffer(1024) As Byte
                 reader = responseSteam.Read(buffer, 0, buffer.Length)
                 Do While reader > 0
-                    ' Clearing SeekImgRun stops the copy and returns at once, skipping the load
-                    ' below.
-                    If Not SeekImgRun Then Exit Sub
+                    ' Clearing SeekImgRun stops the copy, removes the partial file and returns at
+                    ' once, skipping the load below.
+                    If Not SeekImgRun Then targetStream.Close() : responseSteam.Close() : IO.File.Delete(imgBdPath) : Exit Sub
                     targetStream.Write(buffer, 0, reader)
                     reader = responseSteam.Read(buffer, 0, buffer.Length)
                 Loop
@@ -551,7 +551,7 @@ Partial Module ModImg
                     Dim wreq As System.Net.HttpWebRequest = CType(System.Net.HttpWebRequest.Create(backImgWebPath), System.Net.HttpWebRequest)
                     wreq.Timeout = 8000
                     Dim wres As System.Net.HttpWebResponse = CType(wreq.GetResponse(), System.Net.HttpWebResponse)
-                    If Not SeekImgRun Then Exit Sub
+                    If Not SeekImgRun Then wres.Close() : Exit Sub
                     Dim wstream As System.IO.Stream = wres.GetResponseStream()
                     ' blnBackLock stays True while backImg is replaced and is cleared on success.
                     blnBackLock = True
@@ -781,11 +781,12 @@ Partial Module ModImg
                 response = request.GetResponse()
                 ' A failed download leaves that slot Nothing, and particles may pick it.
                 leafImg(i) = New Drawing.Bitmap(response.GetResponseStream)
+                response.Close()
             Catch ex As Exception
             End Try
         Next
         request.Abort()
-        response.Close()
+        If response IsNot Nothing Then response.Close()
         Dim lngLeaf As Integer = urlstr.Length
 
         ' This gives w0 / 40 + 1 leaves, starting at y -100 with x between -100 and w0 - 200.
@@ -984,6 +985,7 @@ mTesting:   ixp = Int(Rnd() * 40)
                     request.Timeout = 3000
                     response = request.GetResponse()
                     chFlowerImgsRr(j) = New Drawing.Bitmap(response.GetResponseStream)
+                    response.Close()
                 Next
                 request.Abort()
                 response.Close()

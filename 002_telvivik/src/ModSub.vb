@@ -233,6 +233,7 @@ Module ModSub
         g.FillRectangle(bsh3, pjz)
         bsh3 = New System.Drawing.SolidBrush(Color.Black)
         g.DrawString(strWord, sf, bsh3, shrx, shry)
+        bsh3.Dispose() : sf.Dispose() : g.Dispose()
     End Sub
     Function DrawWordImg(ByVal myBitmapIn As System.Drawing.Bitmap, ByVal myWord As String, ByVal myFont As System.Drawing.Font, ByVal myPoint As System.Drawing.Point, ByVal blnNx As Boolean) As System.Drawing.Bitmap
         Dim g As Graphics, w As Integer, h As Integer, myBm As System.Drawing.Bitmap
@@ -294,6 +295,7 @@ Module ModSub
             blnFtp = myFtpAccess.ChangeDirectory("/wwwroot/qcmd")
             If Not blnFtp Then
                 MsgBox("查找目录失败，不能下载，请另选时段进行！")
+                myFtpAccess.CloseConnection() : myFtpAccess.QUIT()
                 Return False
             End If
             If System.IO.File.Exists(bdFile) Then     '如果bdFile存在,先复制存在backFile中
@@ -321,6 +323,7 @@ Module ModSub
             End If
 
         Catch ex As Exception
+            If bakFile <> Nothing Then System.IO.File.Copy(bakFile, bdFile, True) : System.IO.File.Delete(bakFile)
             Return False
         End Try
         Return True
@@ -355,7 +358,7 @@ Module ModSub
         Dim resp As HttpWebResponse = request.GetResponse
         Dim respStream As Stream = resp.GetResponseStream()
         request.Timeout = 60 * 1000
-        Dim b(2000000) As Byte
+        Dim b(Math.Max(resp.ContentLength, 2000000)) As Byte
         Dim count As Integer = b.Length()
         Dim pos As Integer = 0
         Dim n As Integer = 0
@@ -367,7 +370,7 @@ Module ModSub
             pos = pos + n
             count = count - n
         End While
-        Dim fs As New FileStream(saveFile, FileMode.OpenOrCreate, FileAccess.Write)
+        Dim fs As New FileStream(saveFile, FileMode.Create, FileAccess.Write)
         fs.Write(b, 0, pos)
         respStream.Close()
         fs.Close()
@@ -449,7 +452,7 @@ Module ModSub
             If System.IO.File.Exists(impFile) Then
                 mdbFileName = Mid(impFile, InStrRev(impFile, "\") + 1)
                 tempFile = tempPath & mdbFileName
-                System.IO.File.Copy(impFile, tempFile)    '把数据文件复制到临时目录，并对临时的数据文件解密
+                System.IO.File.Copy(impFile, tempFile, True)    '把数据文件复制到临时目录，并对临时的数据文件解密
                 impFile = tempFile
                 blnZip = ModFunction.JmjmFile(impFile, MyMm, "out")
                 If blnZip = True Then

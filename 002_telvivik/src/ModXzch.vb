@@ -482,9 +482,9 @@ label_1:
     For i = 0 To yXl1 - 1
       objStr = arrayList1.Item(i) : therance1 = InStr(objStr, ",")
       arrWmWzJj(i, 0) = Mid(objStr, 1, therance1 - 1)
-      n1 = SonIndexMonth(objStr, ",", 2) : arrWmWzJj(i, 1) = Mid(objStr, therance1 + 1, n1 - therance1)
+      n1 = SonIndexMonth(objStr, ",", 2) : arrWmWzJj(i, 1) = Mid(objStr, therance1 + 1, n1 - therance1 - 1)
       therance1 = SonIndexMonth(objStr, ",", 3) : arrWmWzJj(i, 2) = Mid(objStr, n1 + 1, therance1 - n1 - 1)
-      n1 = SonIndexMonth(objStr, ",", 4) : arrWmWzJj(i, 3) = CStr(Mid(objStr, therance1 + 1, n1 - therance1))
+      n1 = SonIndexMonth(objStr, ",", 4) : arrWmWzJj(i, 3) = CStr(Mid(objStr, therance1 + 1, n1 - therance1 - 1))
       arrWmWzJj(i, 4) = CStr(Mid(objStr, n1 + 1))
     Next i
     MeNet.ProgressBar1.Value = 90 : WriteChToGrid(0, CShort(kxOrWx)) : MeNet.ProgressBar1.Value = 100
@@ -720,7 +720,7 @@ label_1:
               For i1 As Integer = 0 To shCnt - 1
                 MdbRow = MdbTable.Rows(i1) : arrWmWzJj(i1, 0) = CStr(MdbRow(0))
                 arrWmWzJj(i1, 1) = CStr(MdbRow(1)) : arrWmWzJj(i1, 2) = CStr(MdbRow(2))
-              Next i1 : WriteChToGrid(0, CShort(shCnt - 1))
+              Next i1 : WriteChToGrid(0, CShort((shCnt + 1) \ 2))
             End If
           Case "相关词"
             StrTable = "yyck" : strData = DirPath & "data\yyck.mdb"
@@ -769,7 +769,7 @@ label_1:
                 MdbRow = MdbTable.Rows(i2) : arrWmWzJj(i2, 0) = CStr(MdbRow(0))
                 arrWmWzJj(i2, 1) = CStr(MdbRow(1)) : arrWmWzJj(i2, 2) = CStr(MdbRow(2))
               Next i2
-              WriteChToGrid(0, CShort(shCnt - 1))
+              WriteChToGrid(0, CShort((shCnt + 1) \ 2))
             End If
           Case "相似词"
             If strKey.Length < 3 Then
@@ -799,7 +799,7 @@ label_1:
                     arrWmWzJj(i2, 1) = CStr(collFj(i2))
                     arrWmWzJj(i2, 2) = CStr(collCy(i2))
                   Next i2
-                  WriteChToGrid(0, CShort(shCnt - 1))
+                  WriteChToGrid(0, CShort((shCnt + 1) \ 2))
                 End If
               End If
             End If
@@ -818,7 +818,7 @@ label_1:
                     MdbRow = MdbTable.Rows(i2) : arrWmWzJj(i2, 0) = CStr(MdbRow(0))
                     arrWmWzJj(i2, 1) = CStr(MdbRow(1)) : arrWmWzJj(i2, 2) = CStr(MdbRow(2))
                   Next i2
-                  WriteChToGrid(0, CShort(shCnt - 1))
+                  WriteChToGrid(0, CShort((shCnt + 1) \ 2))
                 End If
               End If
             End If

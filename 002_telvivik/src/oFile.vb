@@ -57,7 +57,7 @@ Public Class oFile
         thisFileName = arr(arr.Length - 1)
 
         FileExten = Split(thisFileName, ".")
-        m_Exten = FileExten(1)
+        If UBound(FileExten) > 0 Then m_Exten = FileExten(UBound(FileExten))
 
         m_FileName = Replace(thisFileName, "." & m_Exten, "")
 
