@@ -37,11 +37,11 @@ Partial Public Class FormNet
 
 
         Dim strCy As String = Nothing
-        ' The root level exits. Level 1 uses its own text and deeper levels use the parent's, so
+        ' The root level, or no node at all, exits. Level 1 uses its own text and deeper levels use the parent's, so
         ' strCy is always a category name.
-        If MeNet.TreeView1.SelectedNode.Level = 1 Then
+        If MeNet.TreeView1.SelectedNode?.Level = 1 Then
             strCy = MeNet.TreeView1.SelectedNode.Text
-        ElseIf MeNet.TreeView1.SelectedNode.Level > 1 Then
+        ElseIf MeNet.TreeView1.SelectedNode?.Level > 1 Then
             strCy = MeNet.TreeView1.SelectedNode.Parent.Text
         Else
             Exit Sub

@@ -47,9 +47,9 @@ Partial Public Class FormNet
         Dim strRoot As String = Nothing
 
         ' Parent is Nothing only for a level-0 node, which was rejected above, so strRoot in
-        ' practice comes from the parent.
-        If Sub_Main.MeNet.TreeView1.SelectedNode.Parent Is Nothing Then
-            strRoot = Sub_Main.MeNet.TreeView1.SelectedNode.Text
+        ' practice comes from the parent. With no node selected (音码 mode) it stays Nothing.
+        If Sub_Main.MeNet.TreeView1.SelectedNode?.Parent Is Nothing Then
+            strRoot = Sub_Main.MeNet.TreeView1.SelectedNode?.Text
         Else
             strRoot = Sub_Main.MeNet.TreeView1.SelectedNode.Parent.Text
         End If

@@ -39,6 +39,8 @@ Public Class GameTests
         Dim wallNew As String = NewWallpaper()
         Ui(Sub() MeGame.rnuJlzm.PerformClick())
         Assert.True(File.Exists(wallNew))
+        WithoutWallpaper(Sub() Ui(Sub() MeGame.rnuJlzm.PerformClick()))
+        Assert.True(File.Exists(DirPath & "pic\sjback_new.bmp"))
         Search("香")
         Assert.Equal("搜索失败！", MeNet.mnuText.Text)
         Search("猫")
@@ -108,6 +110,12 @@ Public Class GameTests
         Ui(Sub() MeGame.ButtonStart.PerformClick())
         Assert.Equal(0, FormGame.shrMjNo)
         Assert.True(FormGame.blnCjpd)
+        '回合中接连按下句，只有一个倒计时在走
+        Ui(Sub() MeGame.ButtonNext.PerformClick())
+        Ui(Sub() MeGame.ButtonNext.PerformClick())
+        Dim jdjs As Single = Field(Of Single)("jdjs")
+        Threading.Thread.Sleep(1500)
+        Assert.InRange(Field(Of Single)("jdjs") - jdjs, 1, 1500 / Field(Of Integer)("ycshsj") * 1.5)
         '回合中关闭窗口即结束回合，游戏可再开始
         Ui(Sub() MeGame.Close())
         Assert.False(FormGame.blnCjpd)

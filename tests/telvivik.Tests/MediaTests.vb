@@ -25,6 +25,12 @@ Public Class MediaTests
         '图片列表中的词目：背景从网上取来，粒子按字选
         ClickWord("月明星稀")
         Assert.True(WaitFor(Function() Not blnBackLock AndAlso File.Exists(DirPath & "tempImg\" & word.ID & ".jpg")))
+        '背景图存为桌面：存在墙纸旁的 _new.bmp 中，墙纸文件不动
+        Dim wall As String = CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("Wallpaper"))
+        Dim wallBytes() As Byte = File.ReadAllBytes(wall), wallNew As String = NewWallpaper()
+        Ui(Sub() MeGame.rnuBjzm.PerformClick())
+        Assert.Equal(wallBytes, File.ReadAllBytes(wall))
+        Assert.True(File.Exists(wallNew))
         Assert.Equal("fire", partName)
         Assert.True(arrPartImg.Length > 1)
         '已保存的场景
@@ -109,6 +115,14 @@ Public Class MediaTests
                f.Show()
            End Sub)
         Assert.Equal(saved, items.Select(Function(m) m.Checked))
+        '桌面文字颜色：确定写入所选颜色，取消则不改
+        Dim color As String = ReadXml(cfg, "文字颜色", "title")
+        Answer(Sub() MeNet.mnuZmys.PerformClick(), DialogResult.OK, "Dialog")
+        Assert.Equal("设置成功！", MeNet.mnuText.Text)
+        Assert.Equal("0,0,0", ReadXml(cfg, "文字颜色", "title"))
+        ModifyXml(cfg, "文字颜色", "title", color)
+        Answer(Sub() MeNet.mnuZmys.PerformClick(), DialogResult.Cancel, "Dialog")
+        Assert.Equal(color, ReadXml(cfg, "文字颜色", "title"))
         For Each m As ToolStripMenuItem In items
             Ui(Sub() m.PerformClick())
         Next
@@ -130,5 +144,9 @@ Public Class MediaTests
         End Using
         Ui(Sub() MeNet.mnuSc.PerformClick())
         Assert.Equal("词目雷同！", MeNet.mnuText.Text)
+        '没有设墙纸时画在程序自带的图上
+        ClickWord("快乐")
+        WithoutWallpaper(Sub() Ui(Sub() MeNet.mnuSc.PerformClick()))
+        Assert.True(File.Exists(DirPath & "pic\csfg_new.bmp"))
     End Sub
 End Class

@@ -117,9 +117,9 @@ Public Module Program
     End Function
 
     ''' <summary>
-    ''' 执行 action，其间弹出的消息框以 result 回答；返回消息框的文字（没有弹出时为 Nothing）。
+    ''' 执行 action，其间弹出的消息框（或类型名含 dialog 的对话框）以 result 回答；返回消息框的文字（没有弹出时为 Nothing）。
     ''' </summary>
-    Public Function Answer(ByVal action As Action, Optional ByVal result As DialogResult = DialogResult.OK) As String
+    Public Function Answer(ByVal action As Action, Optional ByVal result As DialogResult = DialogResult.OK, Optional ByVal dialog As String = "MessageBox") As String
         Dim text As String = Nothing
         Dim done As Boolean
         Dim watcher As New Thread(Sub()
@@ -128,8 +128,8 @@ Public Module Program
                                           MeNet.BeginInvoke(New Action(Sub()
                                                                            If done Then Exit Sub
                                                                            For Each f As Form In Application.OpenForms
-                                                                               If f.GetType().Name.Contains("MessageBox") Then
-                                                                                   text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                                                               If f.GetType().Name.Contains(dialog) Then
+                                                                                   text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f))
                                                                                    f.DialogResult = result
                                                                                    Exit For
                                                                                End If
@@ -154,6 +154,21 @@ Public Module Program
         If File.Exists(wallNew) Then File.Delete(wallNew)
         Return wallNew
     End Function
+
+    '注册表中没有设墙纸（Wallpaper 为空）时执行 action，之后复原；
+    '与程序打开同一路径的键（mono 中同一路径共用一个键，程序关闭它后须重新打开）
+    Public Sub WithoutWallpaper(ByVal action As Action)
+        Const desktop As String = "Control Panel\Desktop\"
+        Dim wall As Object = Registry.CurrentUser.OpenSubKey(desktop).GetValue("Wallpaper")
+        Registry.CurrentUser.OpenSubKey(desktop, True).SetValue("Wallpaper", "")
+        Try
+            action()
+        Finally
+            Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(desktop, True)
+            key.SetValue("Wallpaper", wall)
+            key.Close()
+        End Try
+    End Sub
 
     '等待条件成立（后台线程完成的工作），最多 seconds 秒
     Public Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 20) As Boolean

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports telvivik
 
 'T2–T5：按类浏览、输入搜索、英语、显示词目
@@ -37,8 +38,15 @@ Public Class SearchTests
         SelectNode("音码\Y")
         Search("ymdx")
         Assert.Equal({"一马当先"}, GridWords())
+        '没有选中结点时仍按音码搜索
+        Ui(Sub() MeNet.TreeView1.SelectedNode = Nothing)
+        Search("ymdx")
+        Assert.Equal({"一马当先"}, GridWords())
+        '临时目录中留有上次的数据副本时照样查询，数据文件不丢
+        File.WriteAllText(DirPath & "tempImg\hzck.db", "")
         SelectNode("词目\第一个字")
         Search("春")
+        Assert.True(File.Exists(DirPath & "data\hzck.db"))
         Assert.Contains("春暖花开", GridWords())
         Assert.All(GridWords(), Sub(w) Assert.StartsWith("春", w))
         SelectNode("词目\最后一字")
@@ -81,6 +89,10 @@ Public Class SearchTests
         ClickWord("action")
         Assert.StartsWith("act_ion" & vbCrLf & "action", Ui(Function() MeNet.RichTextBox1.Text))
         Assert.True(Ui(Function() MeNet.LabSeek.Enabled))
+        '只有一个词也列出并立即打开
+        Search("flo")
+        Assert.Equal({"flower"}, GridWords())
+        Assert.Contains(vbCrLf & "flower" & vbCrLf, Ui(Function() MeNet.RichTextBox1.Text))
     End Sub
 
     <Fact>
