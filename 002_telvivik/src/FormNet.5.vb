@@ -18,7 +18,7 @@ Partial Public Class FormNet
 
         ' A root node is rejected before any other check, so the parent lookup below always has a
         ' child node to work from.
-        If Sub_Main.MeNet.TreeView1.SelectedNode IsNot Nothing AndAlso Sub_Main.MeNet.TreeView1.SelectedNode.Level = 0 Then
+        If Sub_Main.MeNet.TreeView1.SelectedNode?.Level = 0 Then
             Beep()
             mnuText.Text = "先要选择树状视图中的子结点！"
             Return
