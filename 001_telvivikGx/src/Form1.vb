@@ -22,9 +22,7 @@ Public Class Form1
         Dim urlFile As String = "http://updates.example/telvivik/telvivik.txt"
         Dim saveFile As String = DirPath & "telvivik.txt"
         Label1.Text = saveFile
-        Dim YN As Boolean
-        YN = DownLoadData(urlFile, saveFile)
-        If YN = False Then
+        If DownLoadData(urlFile, saveFile) = False Then
             MsgBox("本次文件下载失败，以后再升级！", MsgBoxStyle.Information, "友情提示")
             Try
                 Call System.IO.File.Delete(saveFile)
@@ -71,13 +69,13 @@ Public Class Form1
             Dim totalDownloadedByte As Long = 0
             Dim by As Byte() = New Byte(1024) {}
             Dim osize As Integer
-            osize = st.Read(by, 0, CType(by.Length, Integer))
+            osize = st.Read(by, 0, by.Length)
             Do While (osize > 0)
                 totalDownloadedByte = osize + totalDownloadedByte
                 so.Write(by, 0, osize)
                 Application.DoEvents()
                 ProgressBar1.Value = totalDownloadedByte
-                osize = st.Read(by, 0, CType(by.Length, Integer))
+                osize = st.Read(by, 0, by.Length)
             Loop
             so.Close()
             st.Close()

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Threading
 
-'U1：更新程序在程序目录中运行，下载新的 telvivik 替换旧的，旧的留作 telvivik.bak，再启动新的
+'更新程序在程序目录中运行，下载新的 telvivik 替换旧的，旧的留作 telvivik.bak，再启动新的
 Public Class UpdaterTests
     <Fact>
     Public Sub UpdateReplacesTheProgram()
