@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports telvivik
 
-'T15–T18：词语接龙、词句配对、词句竞猜、词语魔方，及它们所依的规则
+'词语接龙、词句配对、词句竞猜、词语魔方，及它们所依的规则
 Public Class GameTests
     Public Sub New()
         StartProgram()

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports telvivik
 
-'T10–T14：多媒体模式、手工配置媒体、声音、设置、收藏到桌面
+'多媒体模式、手工配置媒体、声音、设置、收藏到桌面
 Public Class MediaTests
     Public Sub New()
         StartProgram()

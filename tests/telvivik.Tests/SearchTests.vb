@@ -1,7 +1,7 @@
 Imports System.IO
 Imports telvivik
 
-'T2–T5：按类浏览、输入搜索、英语、显示词目
+'按类浏览、输入搜索、英语、显示词目
 Public Class SearchTests
     Public Sub New()
         StartProgram()

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports telvivik
 
-'T1、T6–T9、T19：启动、近义反义、造句、结果库、网络与背景、关于
+'启动、近义反义、造句、结果库、网络与背景、关于
 Public Class WordTests
     Public Sub New()
         StartProgram()
