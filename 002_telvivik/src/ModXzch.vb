@@ -666,7 +666,7 @@ label_1:
         For iLoop = 0 To shCnt - 1
           MdbRow = MdbTable.Rows(iLoop) : arrWmWzJj(iLoop, 0) = CStr(MdbRow(0))
           arrWmWzJj(iLoop, 1) = CStr(MdbRow(1)) : arrWmWzJj(iLoop, 2) = CStr(MdbRow(2))
-          arrWmWzJj(iLoop, 3) = MdbRow(3).ToString.ToString : arrWmWzJj(iLoop, 4) = MdbRow(4).ToString.ToString
+          arrWmWzJj(iLoop, 3) = MdbRow(3).ToString : arrWmWzJj(iLoop, 4) = MdbRow(4).ToString
         Next iLoop
         MeNet.ProgressBar1.Value = 60
       ElseIf (tableName = "hfck") Then
