@@ -35,27 +35,27 @@ Partial Public Class FormNet
         If musicFile <> Nothing Then MyPlay.URL = musicFile
     End Sub
 
-    Private Sub LabelJy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelZy.Click
+    Private Sub LabelZy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelZy.Click
         ' An empty URL unloads the current media, which stops playback.
         MyPlay.URL = ""
     End Sub
 
 #Region "界面上按钮触碰动画"
-    Private Sub LabelJy_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelZy.MouseDown
+    Private Sub LabelZy_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelZy.MouseDown
         ' Top is set to an absolute 1, but Left is shifted relative to where it is. The matching
         ' MouseUp must undo both, or the label drifts one pixel on every click.
         sender.top = 1
         sender.left = sender.left + 1
     End Sub
-    Private Sub LabelJy_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelZy.MouseEnter
+    Private Sub LabelZy_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelZy.MouseEnter
         sender.BackColor = Color.White
     End Sub
-    Private Sub LabelJy_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelZy.MouseLeave
+    Private Sub LabelZy_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelZy.MouseLeave
         ' This is the resting colour (ARGB 255, 69, 77, 94) that every Leave handler except
         ' LabSeek's restores.
         sender.BackColor = Color.FromArgb(&HFF, &H45, &H4D, &H5E)
     End Sub
-    Private Sub LabelJy_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelZy.MouseUp
+    Private Sub LabelZy_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelZy.MouseUp
         sender.top = 0
         sender.left = sender.left - 1
     End Sub
@@ -140,18 +140,18 @@ Partial Public Class FormNet
         sender.left = sender.left - 1
     End Sub
 
-    Private Sub LabelJy_MouseUp1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelJy.MouseUp
+    Private Sub LabelJy_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelJy.MouseUp
         sender.top = 0
         sender.left = sender.left - 1
     End Sub
-    Private Sub LabelJy_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelJy.MouseDown
+    Private Sub LabelJy_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LabelJy.MouseDown
         sender.top = 1
         sender.left = sender.left + 1
     End Sub
-    Private Sub LabelJy_MouseEnter1(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelJy.MouseEnter
+    Private Sub LabelJy_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelJy.MouseEnter
         sender.BackColor = Color.White
     End Sub
-    Private Sub LabelJy_MouseLeave1(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelJy.MouseLeave
+    Private Sub LabelJy_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelJy.MouseLeave
         sender.BackColor = Color.FromArgb(&HFF, &H45, &H4D, &H5E)
     End Sub
 #End Region
@@ -297,7 +297,7 @@ Partial Public Class FormNet
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub mnuBjxz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCqbj.Click
+    Private Sub mnuCqbj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCqbj.Click
         SeekImgRun = False
         ' The game window is restored first so that it is visible next to the image browser.
         If MeGame.WindowState = System.Windows.Forms.FormWindowState.Minimized Then

@@ -401,7 +401,7 @@ End Sub
         mnuText.SelectAll()
     End Sub
 
-    Private Sub mnuTextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles mnuText.KeyUp
+    Private Sub mnuText_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles mnuText.KeyUp
         ' Text ending in ！ or ! is a status message, so Enter on it starts no search.
         Dim strCy As String = Strings.Right(Trim(mnuText.Text), 1) : If strCy = "！" OrElse strCy = "!" Then Exit Sub
         If e.KeyCode = Keys.Enter Then
@@ -410,7 +410,7 @@ End Sub
         End If
     End Sub
 
-    Private Sub mnuTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuText.TextChanged
+    Private Sub mnuText_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuText.TextChanged
         ' Before blnStart is set, the colour is left alone. Status messages turn red.
         If blnStart Then
             Select Case Strings.Right(Trim(mnuText.Text), 1)

@@ -8,7 +8,7 @@ Imports System.Drawing.Imaging
 Partial Public Class FormNet
     Inherits System.Windows.Forms.Form
 
-    Private Sub FormWzb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormNet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '销毁剩下的图片
         backImgUrl = Nothing
         backImgUrlChange = Nothing
@@ -102,7 +102,7 @@ Partial Public Class FormNet
     ''' <summary>
     ''' Closing this form ends the whole process, after lowering these two flags.
     ''' </summary>
-    Friend Sub wzb_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Friend Sub FormNet_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         SeekImgRun = False
         FormGame.blnCjpd = False
         '窗体在结束前释放：结束时由终结器释放的菜单输入框会重排已释放的字体而出错
