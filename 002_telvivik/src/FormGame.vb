@@ -494,7 +494,7 @@ Public Class FormGame
         Else
             Dim x As Short = arrWz(n, 0)
             Dim y As Short = arrWz(n, 1)
-            Dim cfRectangle As New Rectangle(x, y, 50, 50)
+            Dim cfRectangle As New Rectangle(x, y, BC, BC)
             g.FillEllipse(Brushes.Black, cfRectangle)
         End If
     End Sub
@@ -898,7 +898,7 @@ Public Class FormGame
         End If
     End Sub
 
-    Private Sub RMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuJlzm.Click
+    Private Sub rnuJlzm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuJlzm.Click
         ' Composing text onto the wallpaper is allowed only in 娱乐 mode.
         If CxFs <> "娱乐" Then
             MeGame.rnuJlzm.Enabled = False
@@ -957,11 +957,11 @@ Public Class FormGame
             End Try
             imgArea.bitSave.Dispose()
             imgArea.grpDraw.Dispose()
-            SystemParametersInfo(20, 0, strsave, 3)
+            SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, strsave, SPIF_UPDATEINIFILE Or SPIF_SENDWININICHANGE)
         End If
     End Sub
 
-    Private Sub RMenu2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuBjzm.Click
+    Private Sub rnuBjzm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuBjzm.Click
         Dim strFilePath As String
         Dim reg As RegistryKey = CurrentUser   '得到注册表根键
         reg = reg.OpenSubKey("Control Panel\Desktop\", True)
@@ -991,7 +991,7 @@ Public Class FormGame
             If InStr(swzmLj, "_new") = 0 Then swzmLj = Mid(swzmLj, 1, Len(swzmLj) - 4) & "_new.bmp"
             BackImgs.Save(swzmLj, ImageFormat.Bmp)
             BackImgs = Nothing
-            SystemParametersInfo(20, 0, swzmLj, 3)
+            SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, swzmLj, SPIF_UPDATEINIFILE Or SPIF_SENDWININICHANGE)
         Catch ex As Exception
 
         End Try
@@ -1035,7 +1035,7 @@ Public Class FormGame
         Dim zb As Bitmap
         Dim fcPart(4) As SolidBrush
         Dim fcpenPart(4) As Pen
-        Dim xxx As Integer
+        Dim cellNo As Integer
         Dim frmdim As FrameDimension
         Dim dd As Date, tspst As TimeSpan
         Dim mfcyj As Integer
@@ -1376,28 +1376,28 @@ ShowMfwc:   '词魔方显示
                         fy = 5 * Math.Sin(fx * 36 * Math.PI / 180)
                     End If
 
-                    For xxx = 0 To 15
-                        If arrWmWzJj(xxx, 2) <> Nothing Then
-                            If arrWmWzJj(xxx, 3) = "h" Then
-                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(xxx, 2), True))
+                    For cellNo = 0 To 15
+                        If arrWmWzJj(cellNo, 2) <> Nothing Then
+                            If arrWmWzJj(cellNo, 3) = "h" Then
+                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(cellNo, 2), True))
                             Else
-                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(xxx, 2), False))
+                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(cellNo, 2), False))
                             End If
                             ' Cells sit on a 52 px pitch (jd) and are 50 px wide (mfR), leaving 2
                             ' px gaps. Cell 6 is column 2, row 1, at x = 214 and y = 192.
-                            shdcg.FillRectangle(col1, New Rectangle(110 + (xxx Mod 4) * jd + 1, 140 + (xxx \ 4) * jd + 1, mfR, mfR))
+                            shdcg.FillRectangle(col1, New Rectangle(110 + (cellNo Mod 4) * jd + 1, 140 + (cellNo \ 4) * jd + 1, mfR, mfR))
                             penlz.Color = Color.White
-                            shdcg.DrawLine(penlz, New Point(110 + (xxx Mod 4) * jd, 140 + (xxx \ 4) * jd), New Point(110 + (xxx Mod 4) * jd + mfR, 140 + (xxx \ 4) * jd))
-                            shdcg.DrawLine(penlz, New Point(110 + (xxx Mod 4) * jd, 140 + (xxx \ 4) * jd), New Point(110 + (xxx Mod 4) * jd, 140 + (xxx \ 4) * jd + mfR))
+                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd))
+                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd + mfR))
                             penlz.Color = Color.Black
-                            shdcg.DrawLine(penlz, New Point(110 + (xxx Mod 4) * jd + mfR, 140 + (xxx \ 4) * jd), New Point(110 + (xxx Mod 4) * jd + mfR, 140 + (xxx \ 4) * jd + mfR))
-                            shdcg.DrawLine(penlz, New Point(110 + (xxx Mod 4) * jd, 140 + (xxx \ 4) * jd + mfR), New Point(110 + (xxx Mod 4) * jd + mfR, 140 + (xxx \ 4) * jd + mfR))
+                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd + mfR))
+                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd + mfR), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd + mfR))
                             If blnPartLock Then
-                                shdcg.DrawString(arrWmWzJj(xxx, 0), fnt, Brushes.White, 110 + (xxx Mod 4) * mfR + 7, 140 + (xxx \ 4) * mfR + 11)
-                                shdcg.DrawString(arrWmWzJj(xxx, 0), fnt, Brushes.Black, 110 + (xxx Mod 4) * mfR + 5, 140 + (xxx \ 4) * mfR + 9)
+                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.White, 110 + (cellNo Mod 4) * mfR + 7, 140 + (cellNo \ 4) * mfR + 11)
+                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.Black, 110 + (cellNo Mod 4) * mfR + 5, 140 + (cellNo \ 4) * mfR + 9)
                             Else
-                                shdcg.DrawString(arrWmWzJj(xxx, 0), fnt, Brushes.White, 110 + (xxx Mod 4) * mfR + 5, 140 + (xxx \ 4) * mfR + 4 + fy + xxx \ 4)
-                                shdcg.DrawString(arrWmWzJj(xxx, 0), fnt, Brushes.Black, 110 + (xxx Mod 4) * mfR + 7, 140 + (xxx \ 4) * mfR + 6 + fy + xxx \ 4)
+                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.White, 110 + (cellNo Mod 4) * mfR + 5, 140 + (cellNo \ 4) * mfR + 4 + fy + cellNo \ 4)
+                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.Black, 110 + (cellNo Mod 4) * mfR + 7, 140 + (cellNo \ 4) * mfR + 6 + fy + cellNo \ 4)
                             End If
                         End If
                     Next
