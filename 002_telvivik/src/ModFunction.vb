@@ -348,7 +348,7 @@ SplitEnd:
         prefix = Nothing
         suffix = Nothing
     End Function '将一个单词分解成若干个词根后缀
-    Public Function ReadImgForStream555(ByVal imgFile As String) As Bitmap
+    Public Function ReadImgForStream(ByVal imgFile As String) As Bitmap
         Dim bitSave2 As New Bitmap(imgFile)
         Dim ms As New MemoryStream
         Dim ms2 As MemoryStream
@@ -373,7 +373,7 @@ SplitEnd:
         ms2 = New MemoryStream
         ms2.Write(b, 0, b.Length)
         ms2.Position = 0
-        ReadImgForStream555 = New Bitmap(New Bitmap(ms2))
+        ReadImgForStream = New Bitmap(New Bitmap(ms2))
         ms2.Dispose()
     End Function '将一个文件以Bitmap文本的形式保存。
     Public Function GetImgForArray(ByVal PicFile As String) As Bitmap
