@@ -102,14 +102,14 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_yx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_yx.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/声效.txt"
+        urlFile = "http://media.example/AutoMv/data/声效.txt"
         ' NetFileReadToArray fills xs by reference, and xs is passed to GetMusicWebPage only when
         ' the read returns True.
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
             ' This category and the next two enable LabelSy and LabelZy after a successful load,
             ' while the later categories leave them as they are.
@@ -122,12 +122,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_yq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_yq.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/器乐.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/器乐.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
             MeNet.LabelSy.Enabled = True
             MeNet.LabelZy.Enabled = True
@@ -138,12 +138,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_zwjd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_zwjd.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/中文歌.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/中文歌.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
             MeNet.LabelSy.Enabled = True
             MeNet.LabelZy.Enabled = True
@@ -154,12 +154,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_wwgq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_wwgq.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/外国歌.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/外国歌.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
         Else
             Beep()
@@ -168,12 +168,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_eg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_eg.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/儿歌.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/儿歌.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
         Else
             Beep()
@@ -182,12 +182,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_bg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_bg.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/悲歌.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/悲歌.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
         Else
             Beep()
@@ -196,12 +196,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_hg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_hg.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/红歌.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/红歌.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
         Else
             Beep()
@@ -210,12 +210,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_lz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_lz.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/励志.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/励志.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
         Else
             Beep()
@@ -224,12 +224,12 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub mnuSy_sh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSy_sh.Click
-        Dim kkk As Boolean
-        Dim nnn As String
+        Dim ok As Boolean
+        Dim urlFile As String
         Dim xs() As String = Nothing
-        nnn = "http://media.example/AutoMv/data/生活.txt"
-        kkk = NetFileReadToArray(nnn, xs)
-        If kkk = True Then
+        urlFile = "http://media.example/AutoMv/data/生活.txt"
+        ok = NetFileReadToArray(urlFile, xs)
+        If ok = True Then
             GetMusicWebPage(xs)
         Else
             Beep()
