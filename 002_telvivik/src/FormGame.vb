@@ -386,7 +386,7 @@ Public Class FormGame
         End Select
         lngynf = lngYsz + shrFs
         ' The score is kept to two decimals.
-        yxjf = "积分：" & CStr(Math.Round(CSng(lngynf), 2))
+        yxjf = "积分：" & CStr(Math.Round(lngynf, 2))
         Select Case lngynf
             Case 0 To 20
                 yxjb = "级别：幼儿园"
@@ -646,13 +646,13 @@ Public Class FormGame
         End If
         backImg = Nothing
         blnCjpd = False
-        Dim ff As String = MeNet.TreeView1.SelectedNode.Text
+        Dim gameName As String = MeNet.TreeView1.SelectedNode.Text
         If CheckBox1.Checked Then
             ButtonNext.Enabled = False
         Else
             ButtonNext.Enabled = True
         End If
-        Select Case ff
+        Select Case gameName
             Case "词句配对"
                 dx = 0 : dy = 0
                 clickJs = 0
@@ -688,13 +688,13 @@ Public Class FormGame
     Private Sub ButtonNon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNon.Click
         ButtonNon.Enabled = False
         Dim tipPlayer As SoundPlayer
-        Dim ff As String = MeNet.TreeView1.SelectedNode.Text
+        Dim gameName As String = MeNet.TreeView1.SelectedNode.Text
         If backImg IsNot Nothing Then
             backImg0 = backImg
         Else
             backImg0 = sjbackImg
         End If
-        Select Case ff
+        Select Case gameName
             Case "词句配对"
                 ' Clearing the flag ends the ShowCjpd loop at its next check.
                 blnCjpd = False   '停止闪烁
@@ -737,11 +737,11 @@ Public Class FormGame
     Private Sub ButtonNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNew.Click
         MeNet.ProgressBar1.Visible = True
         MeNet.ProgressBar1.Value = 10
-        Dim ff As String = MeNet.TreeView1.SelectedNode.Text
+        Dim gameName As String = MeNet.TreeView1.SelectedNode.Text
         shrMjNo = 0
         backImg0 = Nothing
         backImg = Nothing
-        Select Case ff
+        Select Case gameName
             Case "词句配对"
                 MeNet.mnuText.Enabled = True
                 MeNet.mnuText.Text = "正在准备数据！"
@@ -871,16 +871,16 @@ Public Class FormGame
 
     Private Sub TextBox11_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox11.TextChanged
         Dim g As Graphics, tbsr As TextureBrush
-        Dim strr0 As Rectangle, zz As String = Nothing
+        Dim strr0 As Rectangle, gameName As String = Nothing
         If TextBox11.Text <> Nothing Then
             If MeNet.TreeView1.SelectedNode.Parent Is Nothing Then
-                zz = MeNet.TreeView1.SelectedNode.Text
+                gameName = MeNet.TreeView1.SelectedNode.Text
             Else
-                zz = MeNet.TreeView1.SelectedNode.Parent.Text
+                gameName = MeNet.TreeView1.SelectedNode.Parent.Text
             End If
             ' Setting this text in the pairing game is display only and triggers no drawing.
-            If zz = "词句配对" Then Exit Sub
-            If zz = "词语接龙" Then
+            If gameName = "词句配对" Then Exit Sub
+            If gameName = "词语接龙" Then
                 ' Chaining redraws only when the status text is exactly one character long.
                 If Len(MeNet.mnuText.Text) <> 1 Then Exit Sub '按下15空格键后取消接龙功能
                 mX = 0
@@ -1337,9 +1337,9 @@ Public Class FormGame
                         arrPartImg(0).vx = 0 : arrPartImg(0).vy = 7
                         arrPartImg(0).dltL = Int(Rnd() * (w - 20) + 10)
                         arrPartImg(0).dltR = Int(Rnd() * (h - 20) + 10)
-                        Dim xxx1 As Integer = Int(Rnd() * 4)
+                        Dim starNo As Integer = Int(Rnd() * 4)
                         If arrPartImg(1).img Is Nothing Then
-                            Select Case xxx1
+                            Select Case starNo
                                 Case 0
                                     arrPartImg(0).img = My.Resources.QJTFH_星_红色
                                 Case 1
