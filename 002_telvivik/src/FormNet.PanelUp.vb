@@ -162,6 +162,10 @@ br_Explode:
                 End If
             End If
 br_Equal:
+            ' Raised before the word is written: the game window's drawing loop blanks word.cm
+            ' and word.py while this lock is down. It is true after a hit and false after a
+            ' miss; LabelZj_Click reads it.
+            blnZjLock = True
             blnTextLock = True
             word.cm = arrWmWzJj(vIndex, 1)
             word.py = arrWmWzJj(vIndex, 2)
@@ -172,9 +176,6 @@ br_Equal:
             player.Stream = My.Resources.咚咚咚
             player.Load()
             player.Play()
-
-            ' This lock is true after a hit and false after a miss; LabelZj_Click reads it.
-            blnZjLock = True
             Exit Sub
 
         End If
