@@ -1376,31 +1376,36 @@ ShowMfwc:   '词魔方显示
                         fy = 5 * Math.Sin(fx * 36 * Math.PI / 180)
                     End If
 
-                    For cellNo = 0 To 15
-                        If arrWmWzJj(cellNo, 2) <> Nothing Then
-                            If arrWmWzJj(cellNo, 3) = "h" Then
-                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(cellNo, 2), True))
-                            Else
-                                col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(cellNo, 2), False))
+                    ' A game switch can replace arrWmWzJj while the board is being drawn; that
+                    ' frame's board is then dropped.
+                    Try
+                        For cellNo = 0 To 15
+                            If arrWmWzJj(cellNo, 2) <> Nothing Then
+                                If arrWmWzJj(cellNo, 3) = "h" Then
+                                    col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(cellNo, 2), True))
+                                Else
+                                    col1 = New SolidBrush(ColorStringToColor(arrWmWzJj(cellNo, 2), False))
+                                End If
+                                ' Cells sit on a 52 px pitch (jd) and are 50 px wide (mfR), leaving 2
+                                ' px gaps. Cell 6 is column 2, row 1, at x = 214 and y = 192.
+                                shdcg.FillRectangle(col1, New Rectangle(110 + (cellNo Mod 4) * jd + 1, 140 + (cellNo \ 4) * jd + 1, mfR, mfR))
+                                penlz.Color = Color.White
+                                shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd))
+                                shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd + mfR))
+                                penlz.Color = Color.Black
+                                shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd + mfR))
+                                shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd + mfR), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd + mfR))
+                                If blnPartLock Then
+                                    shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.White, 110 + (cellNo Mod 4) * mfR + 7, 140 + (cellNo \ 4) * mfR + 11)
+                                    shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.Black, 110 + (cellNo Mod 4) * mfR + 5, 140 + (cellNo \ 4) * mfR + 9)
+                                Else
+                                    shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.White, 110 + (cellNo Mod 4) * mfR + 5, 140 + (cellNo \ 4) * mfR + 4 + fy + cellNo \ 4)
+                                    shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.Black, 110 + (cellNo Mod 4) * mfR + 7, 140 + (cellNo \ 4) * mfR + 6 + fy + cellNo \ 4)
+                                End If
                             End If
-                            ' Cells sit on a 52 px pitch (jd) and are 50 px wide (mfR), leaving 2
-                            ' px gaps. Cell 6 is column 2, row 1, at x = 214 and y = 192.
-                            shdcg.FillRectangle(col1, New Rectangle(110 + (cellNo Mod 4) * jd + 1, 140 + (cellNo \ 4) * jd + 1, mfR, mfR))
-                            penlz.Color = Color.White
-                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd))
-                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd + mfR))
-                            penlz.Color = Color.Black
-                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd + mfR))
-                            shdcg.DrawLine(penlz, New Point(110 + (cellNo Mod 4) * jd, 140 + (cellNo \ 4) * jd + mfR), New Point(110 + (cellNo Mod 4) * jd + mfR, 140 + (cellNo \ 4) * jd + mfR))
-                            If blnPartLock Then
-                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.White, 110 + (cellNo Mod 4) * mfR + 7, 140 + (cellNo \ 4) * mfR + 11)
-                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.Black, 110 + (cellNo Mod 4) * mfR + 5, 140 + (cellNo \ 4) * mfR + 9)
-                            Else
-                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.White, 110 + (cellNo Mod 4) * mfR + 5, 140 + (cellNo \ 4) * mfR + 4 + fy + cellNo \ 4)
-                                shdcg.DrawString(arrWmWzJj(cellNo, 0), fnt, Brushes.Black, 110 + (cellNo Mod 4) * mfR + 7, 140 + (cellNo \ 4) * mfR + 6 + fy + cellNo \ 4)
-                            End If
-                        End If
-                    Next
+                        Next
+                    Catch ex As Exception
+                    End Try
                     '画顺序现成语
                     If word.cm <> "" Then
                         shdcg.FillRectangle(New SolidBrush(Color.FromArgb(100, 0, 0, 255)), New Rectangle(136 + 4 * mfR, 0, w - (136 + 4 * mfR), h))
